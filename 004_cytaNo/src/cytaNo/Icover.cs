@@ -1,0 +1,33 @@
+using System.Security.Cryptography;
+using System.Windows.Forms;
+
+namespace cytaNo
+{
+	/// <summary>
+	/// Values follow declaration order, so reordering changes them.
+	/// </summary>
+	public enum LanguageType
+	{
+		zh_CN,
+		en_US,
+		vi_VN,
+		th_TH
+	}
+
+	/// <summary>
+	/// Codes are fixed and relied on elsewhere; never renumber or reuse them.
+	/// </summary>
+	public enum RunType
+	{
+		Welmero = 100,
+		iClover = 101,
+		Dongbo = 104,
+		JBHelper = 103,
+		ZJHelper = 105,
+		AirDroid = 106,
+		AAHelper = 107,
+		WeixinEmoticon = 109,
+		KKHelper = 108
+	}
+
+}

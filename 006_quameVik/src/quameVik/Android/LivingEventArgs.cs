@@ -1,0 +1,28 @@
+namespace quameVik.Android
+{
+    using System;
+
+    public class LivingEventArgs : EventArgs
+    {
+        private LivingStep _step = LivingStep.START___;
+
+        private string _errMsg = string.Empty;
+
+        public LivingStep Step
+        {
+            get { return _step; }
+            set { _step = value; }
+        }
+
+        public string ErrMsg
+        {
+            get { return _errMsg; }
+            set { _errMsg = value; }
+        }
+
+        public LivingEventArgs()
+            : base()
+        {
+        }
+    }
+}

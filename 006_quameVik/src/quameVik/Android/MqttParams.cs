@@ -1,0 +1,13 @@
+namespace quameVik.Android
+{
+    using System.Collections.Generic;
+
+    public class MqttParams
+    {
+        public MqttMethodType MethodType = MqttMethodType.INVALID;
+        public Dictionary<object, object> Json = null;
+        public string JsonString = string.Empty;
+        public int MsgID = 0;
+        public bool IsResponse = false;
+    }
+}

@@ -1,0 +1,64 @@
+using System;
+using System.Collections.Generic;
+using System.Threading;
+
+namespace quameVik.Android
+{
+public class MyReset
+{
+    protected static object mLockerReset = new object();
+    /// <summary>
+    /// Events live for the whole process; entries are created on demand and never removed.
+    /// </summary>
+    protected static Dictionary<string, ManualResetEvent> mDictReset = new Dictionary<string, ManualResetEvent>();
+
+    public static ManualResetEvent GetOrSet(ResetType type, string groupKey, string itemKey = "", double timeoutAsSecond = 0d)
+    {
+        // The key joins group and item with an underscore, so "A" with "" becomes "A_", distinct
+        // from "A" with "x".
+        string key = $"{groupKey}_{itemKey}";
+        lock (mLockerReset)
+        {
+            ManualResetEvent item;
+            if (mDictReset.TryGetValue(key, out item) == false)
+            {
+                item = new ManualResetEvent(false);
+                mDictReset[key] = item;
+            }
+            return item;
+        }
+    }
+
+    protected static void Dispose(ManualResetEvent item)
+    {
+        if (item == null)
+            return;
+        try
+        {
+            item.Dispose();
+        }
+        catch (Exception ex)
+        {
+            MyLog.LogException(ex);
+        }
+    }
+
+    public static bool WaitOne(string groupKey, string itemKey = "", double timeoutAsSecond = 0d)
+    {
+        var item = GetOrSet(ResetType.AutoResetEvent, groupKey, itemKey, timeoutAsSecond);
+        // A positive timeout waits that many seconds and returns false on expiry; zero or negative
+        // waits without limit.
+        if (timeoutAsSecond > 0)
+            return item.WaitOne(TimeSpan.FromSeconds(timeoutAsSecond));
+        return item.WaitOne();
+    }
+
+    public static void Set(string groupKey, string itemKey = "")
+    {
+        // Creates the event if missing, so a Set before any WaitOne is kept and releases the next
+        // waiter.
+        var item = GetOrSet(ResetType.AutoResetEvent, groupKey, itemKey);
+        item.Set();
+    }
+}
+}

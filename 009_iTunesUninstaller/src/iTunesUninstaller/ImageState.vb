@@ -1,0 +1,20 @@
+Namespace iTunesUninstaller
+    ''' <summary>
+    ''' all state enum , 
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Enum ImageState
+        ''' <summary>
+        ''' Values start at 1, so a default ImageState (0) matches no member.
+        ''' </summary>
+        OneState = 1
+        TwoState = 2
+        ThreeState = 3
+        FourState = 4
+        FiveState = 5
+        SixState = 6
+        SevenState = 7
+        EightState = 8
+    End Enum
+
+End Namespace
