@@ -27,7 +27,9 @@ namespace cytaNo
 		AirDroid = 106,
 		AAHelper = 107,
 		WeixinEmoticon = 109,
-		KKHelper = 108
+		KKHelper = 108,
+		GarroVik = 102,
+		SelteTra = 110
 	}
 
 }

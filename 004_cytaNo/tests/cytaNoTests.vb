@@ -1,0 +1,86 @@
+Imports AppInfo
+
+Public Class cytaNoTests
+
+    Private Shared Function NewFolder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "cytaNoTests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ' What a path the code joins with backslashes names on this machine.
+    Private Shared Function OnDisk(ByVal path As String) As String
+        Return path.Replace("\", "/")
+    End Function
+
+    <Fact>
+    Public Sub VerbsWriteWavMadeFromTheSource()
+        Dim dir As String = NewFolder()
+        Dim src As String = Path.Combine(dir, "in.silk")
+        File.WriteAllBytes(src, New Byte() {1, 2, 3, 4, 5})
+
+        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", src, Path.Combine(dir, "a.wav")})
+        Global.cytaNo.cytaNo.Main(New String() {"Aud2Wav", src, Path.Combine(dir, "b.wav"), "KEY"})
+
+        For Each name As String In New String() {"a.wav", "b.wav"}
+            Dim wav As Byte() = File.ReadAllBytes(Path.Combine(dir, name))
+            Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(wav, 0, 4))
+            Assert.Equal("WAVE", Text.Encoding.ASCII.GetString(wav, 8, 4))
+            Assert.Equal(New Byte() {1, 2, 3, 4, 5, 0}, wav.Skip(44).ToArray())
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub UnknownVerbWrongCountOrMissingSourceWriteNothing()
+        Dim dir As String = NewFolder()
+        Dim src As String = Path.Combine(dir, "in.aud")
+        Dim dst As String = Path.Combine(dir, "out.wav")
+        File.WriteAllBytes(src, New Byte() {9, 9})
+
+        Global.cytaNo.cytaNo.Main(New String() {"ToMp3", src, dst})
+        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", src})
+        Global.cytaNo.cytaNo.Main(New String() {"Aud2Wav", src, dst})
+        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", Path.Combine(dir, "missing.silk"), dst})
+        Global.cytaNo.cytaNo.Main(New String() {})
+
+        Assert.False(File.Exists(dst))
+    End Sub
+
+    <Fact>
+    Public Sub PrepareWorkspaceMakesTheFolderTree()
+        WorkspaceManager.PrepareWorkspace()
+
+        For Each folder As String In New String() {WorkspaceManager.GetUserUpdatePath(), WorkspaceManager.GetRunModePath(),
+                WorkspaceManager.GetTempRootUpdatePath(), WorkspaceManager.GetUserPluginPath(), WorkspaceManager.GetDataFilePath(),
+                WorkspaceManager.GetUserConfigPath(), WorkspaceManager.GetUserLogPath(), WorkspaceManager.GetUserDataSubPath()}
+            Assert.True(Directory.Exists(OnDisk(folder)), folder)
+        Next
+        Assert.StartsWith(OnDisk(Environment.GetFolderPath(Environment.SpecialFolder.Personal)), OnDisk(WorkspaceManager.GetUserRootPath()))
+    End Sub
+
+    <Fact>
+    Public Sub LogWritesOnlyInTestModeAndLogExceptionAlways()
+        Dim base As String = OnDisk(WorkspaceManager.GetBaseDirectory())
+        Dim marker As String = Path.Combine(base, "test.txt")
+        Dim logs As String = Path.Combine(base, "logs")
+        File.Delete(marker)
+
+        Dim quiet As String = "quiet " & Guid.NewGuid().ToString()
+        Global.cytaNo.Common.Log(quiet)
+        Try
+            File.WriteAllText(marker, "")
+            Global.cytaNo.Common.Log("loud line")
+        Finally
+            File.Delete(marker)
+        End Try
+        Dim logged As String = String.Join("|", Directory.GetFiles(logs).Select(Function(f) File.ReadAllText(f)))
+        Assert.Contains("loud line", logged)
+        Assert.DoesNotContain(quiet, logged)
+
+        Dim failure As String = "failure " & Guid.NewGuid().ToString()
+        Global.cytaNo.Common.LogException(failure, "Title")
+        Dim exceptions As String = String.Join("|", Directory.GetFiles(Path.Combine(base, "exception")).Select(Function(f) File.ReadAllText(f)))
+        Assert.Contains("[FunctionTitle]Title" & Environment.NewLine & failure, exceptions)
+    End Sub
+
+End Class
