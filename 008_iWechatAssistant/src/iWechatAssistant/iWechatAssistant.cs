@@ -137,9 +137,10 @@ namespace iWechatAssistant
     public enum SociaChatType
     {
         /// <summary>
-        /// These values are set explicitly and are not in numeric order. No member is 0, so
-        /// default(SociaChatType) matches no name.
+        /// These values are set explicitly and are not in numeric order. Empty is 0, so
+        /// default(SociaChatType) is Empty.
         /// </summary>
+        Empty = 0,
         Text = 1,
         Picture = 3,
         Voice = 34,
