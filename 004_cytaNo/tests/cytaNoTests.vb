@@ -66,10 +66,10 @@ Public Class cytaNoTests
         File.Delete(marker)
 
         Dim quiet As String = "quiet " & Guid.NewGuid().ToString()
-        Global.cytaNo.Common.Log(quiet)
+        Global.quameVik.CoreFoundation.Common.Log(quiet)
         Try
             File.WriteAllText(marker, "")
-            Global.cytaNo.Common.Log("loud line")
+            Global.quameVik.CoreFoundation.Common.Log("loud line")
         Finally
             File.Delete(marker)
         End Try
@@ -78,7 +78,7 @@ Public Class cytaNoTests
         Assert.DoesNotContain(quiet, logged)
 
         Dim failure As String = "failure " & Guid.NewGuid().ToString()
-        Global.cytaNo.Common.LogException(failure, "Title")
+        Global.quameVik.CoreFoundation.Common.LogException(failure, "Title")
         Dim exceptions As String = String.Join("|", Directory.GetFiles(Path.Combine(base, "exception")).Select(Function(f) File.ReadAllText(f)))
         Assert.Contains("[FunctionTitle]Title" & Environment.NewLine & failure, exceptions)
     End Sub

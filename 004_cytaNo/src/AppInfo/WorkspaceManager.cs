@@ -2,7 +2,7 @@ using System;
 using System.Linq;
 using System.Xml;
 using System.IO;
-using cytaNo;
+using quameVik.CoreFoundation;
 using System.Windows.Forms;
 
 
@@ -12,7 +12,7 @@ namespace AppInfo
     {
         // 运行环境
         private static string mBaseDirectory = string.Empty;
-        private static cytaNo.RunType mRunType = cytaNo.RunType.Welmero;
+        private static RunType mRunType = RunType.Welmero;
         // 目录可写权限是否正常
         private static bool mUserPathWritable = true;
         // 目录使用最佳位置
@@ -108,7 +108,7 @@ namespace AppInfo
 
                     // The AirDroid mode uses its own smaller folder set, created in the branch
                     // below.
-                    if (mRunType != cytaNo.RunType.AirDroid)
+                    if (mRunType != RunType.AirDroid)
                     {
                         CheckDirectory(GetUserPluginPath(), true);
                         CheckDirectory(GetDataFilePath(), true);
@@ -124,13 +124,13 @@ namespace AppInfo
                         CheckDirectory(GetUserDataSubPath(), true);
                     }
 
-                    if (mRunType == cytaNo.RunType.ZJHelper)
+                    if (mRunType == RunType.ZJHelper)
                     {
                         CheckDirectory(GetZJHelperConfigPath(), true);
                         CheckDirectory(GetZJHelperPath(), true);
                         CheckDirectory(GetRunModeSharedPath(), true);
                     }
-                    else if (mRunType == cytaNo.RunType.AirDroid)
+                    else if (mRunType == RunType.AirDroid)
                     {
                         CheckDirectory(GetAirDroidRootPath(), true);
                         CheckDirectory(GetAirDroidLogPath(), true);
@@ -223,12 +223,12 @@ namespace AppInfo
         /// <summary>
         /// Falls back to zh_CN when the name is empty or does not parse to a LanguageType.
         /// </summary>
-        public static cytaNo.LanguageType GetLanguageKind()
+        public static LanguageType GetLanguageKind()
         {
-            cytaNo.LanguageType lt = cytaNo.LanguageType.zh_CN;
+            LanguageType lt = LanguageType.zh_CN;
             try
             {
-                lt = (cytaNo.LanguageType)Enum.Parse(typeof(cytaNo.LanguageType),
+                lt = (LanguageType)Enum.Parse(typeof(LanguageType),
                     LangName.Replace(StringTable.LN9PKoKDFc(1760), StringTable.LN9PKoKDFc(1766)));
             }
             catch
@@ -242,13 +242,13 @@ namespace AppInfo
         /// otherwise the first mode whose exe sits in the base directory is used, in enum order.
         /// With no match the default mode stays.
         /// </summary>
-        private static cytaNo.RunType GetRunType()
+        private static RunType GetRunType()
         {
-            cytaNo.RunType rt = cytaNo.RunType.Welmero;
+            RunType rt = RunType.Welmero;
             try
             {
                 string exeName = Path.GetFileNameWithoutExtension(Application.ExecutablePath);
-                foreach (cytaNo.RunType t in Enum.GetValues(typeof(cytaNo.RunType)))
+                foreach (RunType t in Enum.GetValues(typeof(RunType)))
                 {
                     if (string.Compare(exeName, t.ToString(), true) == 0)
                     {
@@ -257,7 +257,7 @@ namespace AppInfo
                     }
                 }
 
-                foreach (cytaNo.RunType t in Enum.GetValues(typeof(cytaNo.RunType)))
+                foreach (RunType t in Enum.GetValues(typeof(RunType)))
                 {
                     string toolFilePath = GetBaseDirectory()
                         + string.Format("{0}.exe", t.ToString());
@@ -265,7 +265,7 @@ namespace AppInfo
                     {
                         // A launcher named AssistController must not be taken for AirDroid just
                         // because that exe sits beside it.
-                        if (t == cytaNo.RunType.AirDroid
+                        if (t == RunType.AirDroid
                             && exeName == "AssistController")
                         {
                             continue;
@@ -434,7 +434,7 @@ namespace AppInfo
             return mRunType.ToString();
         }
 
-        public static cytaNo.RunType GetRunMode()
+        public static RunType GetRunMode()
         {
             return mRunType;
         }
@@ -547,11 +547,11 @@ namespace AppInfo
                     dirPath = GetBaseDirectory();
                 }
 
-                if (mRunType == cytaNo.RunType.JBHelper)
+                if (mRunType == RunType.JBHelper)
                 {
                     mUserRootPath = string.Format(@"{0}\{1}\"
                         , dirPath.TrimEnd('\\')
-                        , cytaNo.RunType.Welmero.ToString());
+                        , RunType.Welmero.ToString());
                 }
                 else
                 {
@@ -585,7 +585,7 @@ namespace AppInfo
 
         public static string GetMainExecutablePath()
         {
-            if (mRunType == cytaNo.RunType.AirDroid)
+            if (mRunType == RunType.AirDroid)
             {
                 return GetBaseDirectory() + StringTable.LN9PKoKDFc(1726);
             }

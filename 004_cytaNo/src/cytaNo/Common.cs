@@ -4,7 +4,7 @@ using System.Diagnostics;
 using System.IO;
 using AppInfo;
 
-namespace cytaNo
+namespace quameVik.CoreFoundation
 {
     /// <summary>
     /// 公共函数类
@@ -200,6 +200,70 @@ namespace cytaNo
             }
         }
 
+        /// <summary>
+        /// Writes through Log, which writes only in test mode; a forced entry goes through
+        /// LogException instead, which always writes.
+        /// </summary>
+        public static void Log(string text, bool blnForce)
+        {
+            Log(text, string.Empty, blnForce);
+        }
+
+        public static void Log(string text, string funcTitle, bool blnForce)
+        {
+            if (blnForce)
+            {
+                LogException(text, funcTitle);
+                return;
+            }
+            Log(string.IsNullOrEmpty(funcTitle) ? text : "[FunctionTitle]" + funcTitle + "\r\n" + text);
+        }
+
+        public static void LogException(Exception ex, string funcTitle = "")
+        {
+            LogException(ex.ToString(), funcTitle);
+        }
+
+        /// <summary>
+        /// Logs a component's name and version, e.g. "[Version]Player 1.2".
+        /// </summary>
+        public static void LogVersion(string name, string version)
+        {
+            LogException("[Version]" + name + " " + version, string.Empty);
+        }
+        #endregion
+
+        #region machine and version
+        /// <summary>
+        /// The MAC address of the first network interface that is up and not a loopback, as hex
+        /// digits such as "00155D012A3B"; empty when there is none.
+        /// </summary>
+        public static string GetMacAddress()
+        {
+            foreach (System.Net.NetworkInformation.NetworkInterface ni in System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces())
+            {
+                if (ni.OperationalStatus == System.Net.NetworkInformation.OperationalStatus.Up &&
+                    ni.NetworkInterfaceType != System.Net.NetworkInformation.NetworkInterfaceType.Loopback)
+                {
+                    string mac = ni.GetPhysicalAddress().ToString();
+                    if (mac.Length > 0)
+                    {
+                        return mac;
+                    }
+                }
+            }
+            return string.Empty;
+        }
+
+        /// <summary>
+        /// The program's version as one number, its parts joined: "1.2.3.4" gives 1234.
+        /// </summary>
+        public static int GetSoftVersionInt()
+        {
+            int version = 0;
+            int.TryParse(System.Windows.Forms.Application.ProductVersion.Replace(".", ""), out version);
+            return version;
+        }
         #endregion
 
         #region Convert byte array to/from string

@@ -3,8 +3,8 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
 
-Namespace cytaNo
-Friend Class Folder
+Namespace quameVik.CoreFoundation
+Public Class Folder
     Private Shared mAppFolder As String = String.Empty
     Private Shared mDocFolder As String = String.Empty
     Private Shared mAppType As RunType = RunType.Welmero
@@ -185,6 +185,33 @@ Friend Class Folder
         Get
             ' E.g. Documents\Welmero\Cache\, always with a trailing backslash.
             Return DocumentFolder & "Cache\"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 临时目录: the system temp folder's AppName subfolder, e.g. /tmp/Welmero\.
+    ''' </summary>
+    Public Shared ReadOnly Property TempFolder() As String
+        Get
+            Return String.Format("{0}\{1}\", Path.GetTempPath().TrimEnd("\", "/"), AppName)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 配置文件: Config.ini in the document folder.
+    ''' </summary>
+    Public Shared ReadOnly Property ConfigIniFile() As String
+        Get
+            Return DocumentFolder & "Config.ini"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' 截图目录: Documents\<AppName>\ScreenShot\.
+    ''' </summary>
+    Public Shared ReadOnly Property ScreenShotFolder() As String
+        Get
+            Return DocumentFolder & "ScreenShot\"
         End Get
     End Property
 

@@ -1,7 +1,7 @@
 using System.Security.Cryptography;
 using System.Windows.Forms;
 
-namespace cytaNo
+namespace quameVik.CoreFoundation
 {
 	/// <summary>
 	/// Values follow declaration order, so reordering changes them.

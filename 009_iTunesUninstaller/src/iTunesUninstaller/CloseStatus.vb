@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' None is 0, which is the value of an unset CloseStatus.
     ''' </summary>

@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' None is 6, not 0, so an unset FormDock defaults to TopLeft.
     ''' </summary>

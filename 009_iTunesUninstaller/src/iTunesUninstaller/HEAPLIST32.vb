@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' Field order and types fix the sequential memory layout, so do not reorder them.
     ''' </summary>

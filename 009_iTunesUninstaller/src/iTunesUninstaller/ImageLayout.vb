@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' Horizontal is 0, so an unset ImageLayout defaults to Horizontal.
     ''' </summary>

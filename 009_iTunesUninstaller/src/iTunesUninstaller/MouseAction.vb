@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' this is an enumeration ,in this program,Form will be changed include some properties,
     ''' the control is similar to form.

@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' Each state has an explicit value, so reordering members keeps the stored numbers.
     ''' </summary>

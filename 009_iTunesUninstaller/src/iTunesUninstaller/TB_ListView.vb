@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     ''' <summary>
     ''' these are message for set listview icon spacing.
     ''' </summary>

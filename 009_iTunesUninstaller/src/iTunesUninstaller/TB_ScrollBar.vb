@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
     Public Enum TB_ScrollBar
         SB_LINEUP = 0
         SB_LINEDOWN = 1

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
 Partial Public Class tbBase
     Inherits System.Windows.Forms.Form
 

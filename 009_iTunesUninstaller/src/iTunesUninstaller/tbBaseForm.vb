@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
 Public Class tbBaseForm
     Inherits tbBase
 

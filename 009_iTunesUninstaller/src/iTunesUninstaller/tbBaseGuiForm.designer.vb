@@ -1,4 +1,4 @@
-Namespace iTunesUninstaller
+Namespace quameVik.Components
 Partial Class tbBaseGuiForm
     Inherits tbBaseForm
 

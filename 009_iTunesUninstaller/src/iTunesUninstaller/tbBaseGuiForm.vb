@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 
-Namespace iTunesUninstaller
-Partial Class tbBaseGuiForm
+Namespace quameVik.Components
+Partial Public Class tbBaseGuiForm
 
     '-----定义一些私有的成员变量----'
     ''' <summary>

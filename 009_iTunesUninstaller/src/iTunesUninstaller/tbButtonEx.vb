@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.Drawing
 Imports System
 
-Namespace iTunesUninstaller
+Namespace quameVik.Components
 <DefaultEvent("Click")> _
 Public Class tbButtonEx
     Inherits tbButton
