@@ -7,6 +7,7 @@ using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 
+#if LEFT_OUT // copies of WebSocket4Net's JSON handlers and handshake reader; see README
 namespace itMUrIi6rXM5n4iQGWx
 {
 	internal class ActionMessageHandler<TMessage> : qV6MGpi3IhcnV1Q80oM.MessageHandlerBase<TMessage>
@@ -152,6 +153,7 @@ namespace HandshakeProtocol
 		}
     }
 }
+#endif
 
 namespace UXIHvNvSqRsVmG6Ca2G
 {
@@ -265,6 +267,7 @@ namespace quameVik.Device
 	}
 }
 
+#if LEFT_OUT // a copy of WebSocket4Net's frame processor; see README
 namespace FrameProcessing
 {
 	internal interface IFrameProcessor
@@ -272,6 +275,7 @@ namespace FrameProcessing
 		int ProcessFrame(int lastLength, WebSocket4Net.Protocol.WebSocketDataFrame frame, out IFrameProcessor nextProcessor);
 	}
 }
+#endif
 
 namespace NativeShortLayouts
 {
@@ -288,6 +292,7 @@ namespace NativeShortLayouts
 	}
 }
 
+#if LEFT_OUT // a record of another program's obfuscated types; see README
 namespace NativeBufferLayouts
 {
 	[StructLayout(LayoutKind.Sequential, Pack = 2)]
@@ -303,3 +308,4 @@ namespace NativeBufferLayouts
 		public tXmepSvTQgFAa7g2s0W.DGHrlnvDH4XCh4XSOmn[] Entries;
 	}
 }
+#endif

@@ -261,6 +261,7 @@ namespace quameVik.CoreModule
 	[Serializable]
 	public class VipInfoExtend
 	{
+		public bool Isvip { get; set; }
 		public int UserType
 		{
 			get

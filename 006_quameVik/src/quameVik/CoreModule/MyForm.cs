@@ -14,7 +14,6 @@ using quameVik.Components;
 
 using quameVik.CoreFoundation;
 using quameVik.Android;
-using quameVik.CoreUtility;
 
 #endregion
 namespace quameVik.CoreModule

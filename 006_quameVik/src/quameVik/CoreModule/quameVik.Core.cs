@@ -10,10 +10,10 @@ using System.Windows.Forms;
 using System.ServiceProcess;
 using Microsoft.Win32;
 using System.Security.Cryptography;
-using BTCommon;
 
 namespace quameVik.CoreModule
 {
+#if LEFT_OUT // 007's copies of MyColor, MyControl and MyFont are built (006 keeps skPoint onward)
 	public class MyColor
 	{
 		public static System.Drawing.Color UnderPageBackgroundColor { get; }
@@ -104,11 +104,12 @@ namespace quameVik.CoreModule
 		public static System.Drawing.Font CreateFont(string fontName, float fontSize, bool isBold = false, bool isUnderline = false) { return default(System.Drawing.Font); }
 		public static System.Drawing.Font CreateFont(System.Drawing.FontFamily fontFamily, float fontSize, bool isBold = false, bool isUnderline = false) { return default(System.Drawing.Font); }
 	}
+#endif
 	/// <summary>
 	/// Marked serializable so recorded points can be stored along with a key item.
 	/// </summary>
 	[Serializable()]
-	public class skPoint
+	public partial class skPoint
 	{
 		public System.Drawing.Point Location;
 		/// <summary>
@@ -123,7 +124,7 @@ namespace quameVik.CoreModule
 	/// Serializable because key items are stored as part of a saved key layout.
 	/// </summary>
 	[Serializable()]
-	public class skKeyItem
+	public partial class skKeyItem
 	{
 		public skKeyType Type;
 		public System.Drawing.Rectangle Frame;
@@ -200,8 +201,8 @@ namespace quameVik.CoreModule
 		/// Two entry points exist: this one takes a keyboard key, the other a key code string. With
 		/// no layout given, this one takes info as null.
 		/// </summary>
-		public static bool Run(quameVik.Cast.BluetoothDevice dev, System.Windows.Forms.Keys keyData, skKeyInfo info = null) { return default(bool); }
-		public static bool Run(quameVik.Cast.BluetoothDevice dev, string keyCode, skKeyInfo info) { return default(bool); }
+		public static bool Run(BluetoothDevice dev, System.Windows.Forms.Keys keyData, skKeyInfo info = null) { return default(bool); }
+		public static bool Run(BluetoothDevice dev, string keyCode, skKeyInfo info) { return default(bool); }
 		public static skKeyInfo Load(string mapPath, skKeyInfo infoDefault = null) { return default(skKeyInfo); }
 		public static void Reload() { }
 		public static void SaveCurrentMap(skKeyInfo info) { }
@@ -209,6 +210,7 @@ namespace quameVik.CoreModule
 		public static void SaveConfig(string mapPath) { }
 		public static bool Delete(string mapPath) { return default(bool); }
 	}
+#if LEFT_OUT // 007's copies of MyResource, skBatteryBar, skRadioButton and skCheckBox are built
 	/// <summary>
 	/// Process-wide cache of images, raw bytes, icons and paths loaded from the embedded resources
 	/// or from files.
@@ -283,4 +285,5 @@ namespace quameVik.CoreModule
 	public class skCheckBox : skButton
 	{
 	}
+#endif
 }

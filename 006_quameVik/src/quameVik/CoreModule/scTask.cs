@@ -9,7 +9,7 @@ namespace quameVik.CoreModule
     /// <summary>
     /// 传入一个脚本路径，依次执行每个设备；路径数量可以执行很多次
     /// </summary>
-    public class scTask : EventArgs, IDisposable
+    public partial class scTask : EventArgs, IDisposable
     {
         #region Variable
 

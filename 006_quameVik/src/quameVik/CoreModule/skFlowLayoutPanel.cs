@@ -16,7 +16,7 @@ namespace quameVik.CoreModule
     /// skControlsInfoList, separated by mMarginItem. It can draw a group label, grid rectangles,
     /// separator images and an empty-state icon and text.
     /// </summary>
-    public class skFlowLayoutPanel : skPanel, IExtenderProvider
+    public partial class skFlowLayoutPanel : skPanel, IExtenderProvider
     {
         private FlowLayoutSettings mFlowLayoutSettings;
         private static Assembly mLayoutAssembly;
@@ -85,7 +85,7 @@ namespace quameVik.CoreModule
                 {
                     if (this.skControlsTable == null)
                     {
-                        this.skControlsTable = new System.ComponentModel.PropertyStore();
+                        this.skControlsTable = new System.Collections.Hashtable();
                     }
 
                     this.skControlsTable[control] = value;
@@ -94,7 +94,7 @@ namespace quameVik.CoreModule
                 {
                     // Clearing stores null instead of false, so later reads fall back to the
                     // default false.
-                    this.skControlsTable.SetValue(control, null);
+                    this.skControlsTable[control] = null;
                 }
 
                 // Layout is performed only when the value actually changes.
@@ -106,7 +106,7 @@ namespace quameVik.CoreModule
         {
             get
             {
-                return FlowLayoutEngine.Instance;
+                return base.LayoutEngine;
             }
         }
 

@@ -142,6 +142,8 @@ namespace quameVik.CoreModule
         private List<Image> m_listImage;
 
         //图像
+        public int Count { get { return m_listImage.Count; } }
+
         public List<Image> GetListImage()
         {
             return m_listImage;

@@ -17,6 +17,24 @@ namespace quameVik.CoreModule
 
         private Image mImage = null;
 
+        /// <summary>
+        /// The location, kept inside the parent's client area when set.
+        /// </summary>
+        public Point LocationWithFormBounds
+        {
+            get { return Location; }
+            set
+            {
+                Point pos = value;
+                if (Parent != null)
+                {
+                    pos.X = Math.Max(0, Math.Min(pos.X, Parent.ClientSize.Width - Width));
+                    pos.Y = Math.Max(0, Math.Min(pos.Y, Parent.ClientSize.Height - Height));
+                }
+                Location = pos;
+            }
+        }
+
         private PictureBoxSizeMode mSizeMode = PictureBoxSizeMode.Normal;
         public PictureBoxSizeMode SizeMode
         {

@@ -47,6 +47,21 @@ namespace quameVik.CoreModule
             }
         }
 
+        /// <summary>
+        /// The family the skinned forms use: the bundled family when it is installed, otherwise
+        /// the system's default family.
+        /// </summary>
+        public static string DefaultFontFamilyName
+        {
+            get
+            {
+                using (Font font = new Font(g_ReplaceFontFamily, g_DefaultFontSize))
+                {
+                    return font.Name == g_ReplaceFontFamily ? g_ReplaceFontFamily : SystemFonts.DefaultFont.FontFamily.Name;
+                }
+            }
+        }
+
         public static string ReplaceFontFamily
         {
             get

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using Google.ProtocolBuffers;
 using System.Runtime.InteropServices;
 
 using ProtoBuf;

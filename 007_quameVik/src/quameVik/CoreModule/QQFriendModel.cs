@@ -1,4 +1,3 @@
-using Google.ProtocolBuffers;
 using System.Runtime.InteropServices;
 using ProtoBuf;
 

@@ -485,6 +485,33 @@ namespace quameVik.CoreModule
             SetPngBackground(null, topLeftColor);
         }
 
+        /// <summary>
+        /// Repaints the backdrop with the shape filled in under the image (no shape: the image
+        /// alone).
+        /// </summary>
+        public void SetCustomGraphics(GraphicsPath graphicsPath)
+        {
+            SetPngBackground(graphicsPath, graphicsPath == null ? null : new SolidBrush(this.BackColor));
+        }
+
+        /// <summary>
+        /// (From 006's copy.) The bitmap is applied once, at the form's current Location. Later
+        /// moves of the main form create a new backdrop instead of redrawing this one.
+        /// </summary>
+        protected override void OnShown(EventArgs e)
+        {
+            if (this.TransparentImage != null)
+            {
+                // A temporary Bitmap copy is made so it can be disposed right after upload without
+                // touching the caller's image.
+                using (Bitmap bitmap = new Bitmap(this.TransparentImage))
+                {
+                    PerPixelAlphaBlend.SetBitmap(bitmap, this.Location.X, this.Location.Y, this.Handle);
+                }
+            }
+            base.OnShown(e);
+        }
+
         protected override CreateParams CreateParams
         {
             get

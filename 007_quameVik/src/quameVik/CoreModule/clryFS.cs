@@ -5,9 +5,6 @@ using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 using quameVik.CoreFoundation;
 using quameVik.Android;
-using quameVik.HtmlElements;
-using iTool.Android.Enums;
-using iTool.Android.Layouts;
 
 namespace quameVik.CoreModule
 {

@@ -15,7 +15,7 @@ namespace quameVik.CoreModule
     /// button, icon and shadow settings and runs one shared load, close and paint sequence.
     /// Subclasses hook in through the empty virtual methods.
     /// </summary>
-    public class skForm : skFormBase
+    public partial class skForm : skFormBase
 	{
 		/// <summary>
 		/// Runs once before any skForm is built, so fonts are set up before a form reads
@@ -743,15 +743,15 @@ namespace quameVik.CoreModule
             }
             bool blnCancelClose = false;
             // Subclasses set the flag to report a cancelled close. e.Cancel is left alone, so the
-            // form still closes; the flag only decides between DialogResult No (flag set) and
-            // Cancel (flag clear).
+            // form still closes; the flag gives DialogResult No, and a close with no result yet
+            // (not by a button that set one) gives Cancel.
             BeforeFormClose(ref blnCancelClose);
             base.OnClosing(e);
             if (blnCancelClose)
             {
                 this.DialogResult = System.Windows.Forms.DialogResult.No;
             }
-            else
+            else if (this.DialogResult == System.Windows.Forms.DialogResult.None)
             {
                 this.DialogResult = System.Windows.Forms.DialogResult.Cancel;
             }

@@ -9,7 +9,7 @@ namespace quameVik.CoreModule
 	/// <summary>
 	/// 文本控件
 	/// </summary>
-	public class skLabel : skControlBorder
+	public partial class skLabel : skControlBorder
 	{
 		/// <summary>
 		/// 文本
@@ -845,6 +845,7 @@ namespace quameVik.CoreModule
 				mHeight += mMarginVertical;
 			}
 			AdjustSize();
+			LayoutSpecial();
 		}
 		
 		/// <summary>

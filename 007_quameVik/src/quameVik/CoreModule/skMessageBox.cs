@@ -8,7 +8,7 @@ using System.Windows.Forms;
 
 namespace quameVik.CoreModule
 {
-    public class skMessageBox : skForm
+    public partial class skMessageBox : skForm
     {
         protected MessageBoxButtons mButtons;
         protected skMsgInfo mInfo;
@@ -537,6 +537,8 @@ namespace quameVik.CoreModule
                 mInfo.Checked = mCheckBox.Checked;
             }
             mCheckBox = null;
+            // An input box closed with OK hands the typed text back through SourceText.
+            if (DialogResult == DialogResult.OK && mTextBox != null) { mInfo.SourceText = mTextBox.Text; }
             // Both countdowns are stopped so no tick reaches a form that is closing.
             if (mEnableTimer != null) { mEnableTimer.Stop(); }
             if (mTimer != null) { mTimer.Stop(); }

@@ -11,7 +11,7 @@ namespace quameVik.CoreModule
     /// A bordered control that hosts a standard TextBox (mTextBox) and re-exposes its properties
     /// and events on the outer control.
     /// </summary>
-    public class skTextBox : skControlBorder
+    public partial class skTextBox : skControlBorder
     {
         #region Events        
         /// <summary>
@@ -101,7 +101,7 @@ namespace quameVik.CoreModule
             set {  }
         }
         public override Boolean Focused { get { return true; } }
-        public TextBox InnerTextBox { get { return null; } }
+        public TextBox InnerTextBox { get { return mTextBox; } }
         public String[] Lines { get { return null; } }
         public Boolean skEnterWithValidating
         {
@@ -176,8 +176,8 @@ namespace quameVik.CoreModule
         , DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)]
         public override String Text
         {
-            get { return null; }
-            set { }
+            get { return mTextBox.Text; }
+            set { mTextBox.Text = value; }
         }
         /// <summary>
         /// Font is re-exposed for the designer in the same way as Text.
@@ -275,7 +275,11 @@ namespace quameVik.CoreModule
         /// <summary>
         /// Parameterless so the Windows Forms designer can create the control.
         /// </summary>
-        public skTextBox() { }
+        public skTextBox()
+        {
+            mTextBox = new TextBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
+            Controls.Add(mTextBox);
+        }
         #endregion
 
         #region Private Method

@@ -1,4 +1,3 @@
-using Plist;
 using System.Web;
 
 

@@ -3,7 +3,6 @@ using quameVik.Components;
 using quameVik.CoreFoundation;
 using quameVik.Device;
 using System.Windows.Forms;
-using quameVik.Core;
 
 namespace quameVik.Update 
 {

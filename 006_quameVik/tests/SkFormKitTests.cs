@@ -1,0 +1,190 @@
+using System;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using quameVik.CoreModule;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace BTPhone.Tests
+{
+    public class SkFormKitTests
+    {
+        class TestForm : skForm
+        {
+            public bool ControlsInited;
+            protected override void InitControls() { ControlsInited = true; }
+            public void Send(int msg, int wParam, int x, int y)
+            {
+                Message m = Message.Create(Handle, msg, (IntPtr)wParam, (IntPtr)((y << 16) | (x & 0xFFFF)));
+                WndProc(ref m);
+                LastResult = (int)m.Result;
+            }
+            public int LastResult;
+        }
+
+        class TestLabel : skLinkLabel
+        {
+            public void Click(Point p)
+            {
+                OnMouseDown(new MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0));
+                OnMouseUp(new MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0));
+            }
+        }
+
+        static void Pump(int milliseconds)
+        {
+            DateTime end = DateTime.Now.AddMilliseconds(milliseconds);
+            while (DateTime.Now < end)
+            {
+                Application.DoEvents();
+                System.Threading.Thread.Sleep(10);
+            }
+        }
+
+        /// Runs the action on the open dialog of type T once it shows, while the caller's modal call runs.
+        static void WhenShown<T>(Action<T> action) where T : Form
+        {
+            Timer timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                T box = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.Visible);
+                if (box == null) return;
+                timer.Stop();
+                action(box);
+            };
+            timer.Start();
+        }
+
+        [Fact]
+        public void FormLoadsAndMovesAndResizesFromMouseMessages()
+        {
+            using (TestForm form = new TestForm { StartPosition = FormStartPosition.Manual, Location = new Point(100, 100), Size = new Size(300, 200) })
+            {
+                WinMsg raised = null;
+                form.WinMsg += (s, e) => { if (e.m.Msg == WindowMessages.gvSysComand) raised = e; };
+                form.Show();
+                Pump(200);
+                Assert.True(form.ControlsInited);
+                Assert.Equal(FormBorderStyle.None, form.FormBorderStyle);
+                Assert.False(form.ShowInTaskbar);
+
+                // A press in the body asks for a system move; dragging moves the form with the cursor.
+                form.Send(0x0201, 1, 150, 100);
+                Assert.Equal(WindowMessages.gvScMove, (int)raised.m.WParam);
+                Cursor.Position = new Point(400, 300);
+                form.Send(0x0200, 1, 150, 100);
+                form.Send(0x0202, 0, 150, 100);
+                Assert.Equal(new Point(250, 200), form.Location);
+
+                // The corner and edge strips answer the hit test with the resize codes.
+                form.Send(WindowMessages.gvWmNcHitTest, 0, form.Right - 2, form.Bottom - 2);
+                Assert.Equal(WM_NCHITTEST.HTBOTTOMRIGHT, form.LastResult);
+                form.Send(WindowMessages.gvWmNcHitTest, 0, form.Left + 1, form.Top + 100);
+                Assert.Equal(WM_NCHITTEST.HTLEFT, form.LastResult);
+                form.Send(WindowMessages.gvWmNcHitTest, 0, form.Left + 150, form.Top + 100);
+                Assert.Equal(WM_NCHITTEST.HTCLIENT, form.LastResult);
+            }
+        }
+
+        [Fact]
+        public void SpecialTextOfALinkLabelRaisesItsEventWhenClicked()
+        {
+            using (Form host = new Form())
+            {
+                TestLabel label = new TestLabel { Size = new Size(300, 30) };
+                host.Controls.Add(label);
+                host.Show();
+                label.Text = "Read the help page";
+                label.AddSpecial("help", label.Font, Color.Blue);
+                skItemInfo clicked = null;
+                label.ItemClick += (s, e) => clicked = e;
+
+                label.Click(new Point(2, 2));
+                Assert.Null(clicked);
+                Rectangle region = label.GetItemFirst("help").Region;
+                label.Click(new Point(region.X + region.Width / 2, region.Y + region.Height / 2));
+                Assert.Equal("help", clicked.Key);
+            }
+        }
+
+        [Fact]
+        public void MessageBoxButtonsGiveTheirDialogResult()
+        {
+            WhenShown<skMessageBox>(box => box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.No).PerformClick());
+            Assert.Equal(DialogResult.No, skMessageBox.Show("Delete the file?", "Files", MessageBoxButtons.YesNo));
+        }
+
+        [Fact]
+        public void InputBoxReturnsTheTypedText()
+        {
+            skMsgInfo info = new skMsgInfo { SourceText = "old name" };
+            WhenShown<skMessageBox>(box =>
+            {
+                box.Controls.OfType<skTextBox>().Single().InnerTextBox.Text = "new name";
+                box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.OK).PerformClick();
+            });
+            Assert.Equal(DialogResult.OK, skInputBox.Show("Rename", "Files", info));
+            Assert.Equal("new name", info.SourceText);
+        }
+
+        [Fact]
+        public void NoticesShowByTheirControlAndCloseThemselves()
+        {
+            using (Form host = new Form { StartPosition = FormStartPosition.Manual, Location = new Point(50, 60), Size = new Size(400, 300) })
+            {
+                host.Show();
+                Pump(100);
+                skSplashBox.Show("Saved", host, 0.3);
+                skSplashBoxNew.Show("Copied", host, 0.3);
+                Form box = Application.OpenForms.OfType<skSplashBox>().Single();
+                Form boxNew = Application.OpenForms.OfType<skSplashBoxNew>().Single();
+                Assert.True(box.Visible && boxNew.Visible);
+                Assert.Equal(host.PointToScreen(Point.Empty), box.Location);
+                Assert.Equal(host.PointToScreen(Point.Empty), boxNew.Location);
+
+                Pump(1000);
+                Assert.True(box.IsDisposed);
+                Assert.True(boxNew.IsDisposed);
+            }
+        }
+
+        static bool HasColor(Bitmap bmp, Rectangle area, Func<Color, bool> match)
+        {
+            for (int x = area.Left; x < area.Right; x++)
+                for (int y = area.Top; y < area.Bottom; y++)
+                    if (match(bmp.GetPixel(x, y))) return true;
+            return false;
+        }
+
+        [Fact]
+        public void FlowPanelLaysOutItsItemsAndPaintsGroupNameAndNoDataHint()
+        {
+            using (Form host = new Form { Size = new Size(500, 400) })
+            {
+                skFlowLayoutPanel panel = new skFlowLayoutPanel { Size = new Size(300, 100), BackColor = Color.White, skGroupName = "Games", skGroupNameColor = Color.Red, skShowGroup = true, skGroupNamePlaceItem = 1 };
+                host.Controls.Add(panel);
+                Panel first = new Panel { Size = new Size(50, 40) };
+                Panel second = new Panel { Size = new Size(50, 40) };
+                panel.Controls.Add(first);
+                panel.Controls.Add(second);
+                host.Show();
+                Assert.Equal(new Point(50 + panel.skMarginItem, 0), second.Location);
+
+                Bitmap bmp = new Bitmap(panel.Width, panel.Height);
+                panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
+                Assert.True(HasColor(bmp, new Rectangle(0, 50, 100, 50), c => c.R > 180 && c.G < 100 && c.B < 100));
+
+                Bitmap icon = new Bitmap(20, 20);
+                using (Graphics g = Graphics.FromImage(icon)) g.Clear(Color.Blue);
+                skFlowLayoutPanel empty = new skFlowLayoutPanel { Size = new Size(300, 100), BackColor = Color.White, skShowNoData = true, skNoDataImage = icon, skNoDataText = "Nothing here", skNoDataTextColor = Color.Red, skNoDataTextFont = new Font(FontFamily.GenericSansSerif, 10f) };
+                host.Controls.Add(empty);
+                Bitmap hint = new Bitmap(empty.Width, empty.Height);
+                empty.DrawToBitmap(hint, new Rectangle(Point.Empty, empty.Size));
+                Assert.Equal(Color.Blue.ToArgb(), hint.GetPixel(empty.Width - 10, empty.Height / 2).ToArgb());
+                Assert.True(HasColor(hint, new Rectangle(100, 0, 200, 100), c => c.R > 180 && c.G < 100 && c.B < 100));
+            }
+        }
+    }
+}

@@ -1,0 +1,12 @@
+namespace quameVik.CoreFoundation
+{
+    /// <summary>
+    /// What ThreadMgr does with a named thread.
+    /// </summary>
+    public enum ThreadOP
+    {
+        None,
+        Start,
+        Stop
+    }
+}
