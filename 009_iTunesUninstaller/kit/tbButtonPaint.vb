@@ -139,6 +139,7 @@ Partial Public Class tbButton
         If m_ShowNew AndAlso m_imgNew IsNot Nothing Then
             g.DrawImage(m_imgNew, Width - m_imgNew.Width, 0, m_imgNew.Width, m_imgNew.Height)
         End If
+        PaintProgressAndDot(g)
     End Sub
 
     Private Function GetTextFlags(ByVal align As ContentAlignment) As TextFormatFlags

@@ -9,7 +9,7 @@ namespace quameVik.CoreFoundation
     /// <summary>
     /// 公共函数类
     /// </summary>
-    public class Common
+    public partial class Common
     {
         #region static constructor
         static Common()

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports System.Xml
 
 Namespace quameVik.CoreFoundation
-Public Class Folder
+Partial Public Class Folder
     Private Shared mAppFolder As String = String.Empty
     Private Shared mDocFolder As String = String.Empty
     Private Shared mAppType As RunType = RunType.Welmero

@@ -29,7 +29,18 @@ namespace quameVik.CoreFoundation
 		WeixinEmoticon = 109,
 		KKHelper = 108,
 		GarroVik = 102,
-		SelteTra = 110
+		SelteTra = 110,
+		// Programs of the live-update forms (part 003).
+		Aurora = 111,
+		QuamevikHelper = 112,
+		Smart = 113,
+		Rollback20 = 114,
+		wxbeichuan = 115,
+		Panda = 116,
+		iPodBackup = 117,
+		iTongzs = 118,
+		Recovery = 119,
+		racebowl = 120
 	}
 
 }

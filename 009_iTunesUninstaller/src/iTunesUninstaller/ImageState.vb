@@ -15,6 +15,14 @@ Namespace quameVik.Components
         SixState = 6
         SevenState = 7
         EightState = 8
+        ' The newer designers' names, by the count of slices of the image strip: a strip of one
+        ' image (NoneState, OneUp), of three (ThreeUp, Leave) or of four (FourUp, Down).
+        NoneState = 1
+        OneUp = 1
+        ThreeUp = 3
+        Leave = 3
+        FourUp = 4
+        Down = 4
     End Enum
 
 End Namespace

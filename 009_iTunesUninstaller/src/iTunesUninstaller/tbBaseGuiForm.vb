@@ -200,12 +200,16 @@ Partial Public Class tbBaseGuiForm
     End Property
 
     <System.ComponentModel.Description("九宫切割参数，用于指定 tbGuiBackground 的绘图方式。WidthLeft，HeightTop，WidthRight，HeightBotttom")> _
-    Public ReadOnly Property tbSplit() As String
+    Public Property tbSplit() As String
         Get
-            ' This is read-only and returns the text form of the nine-slice margins, in the order
+            ' The text form of the nine-slice margins (the setter parses the same form), in the order
             ' WidthLeft, HeightTop, WidthRight, HeightBottom.
             Return Me.m_Split.GetString
         End Get
+        Set(ByVal value As String)
+            Me.m_Split = tbSplitStructure.FromString(value)
+            Me.Invalidate()
+        End Set
     End Property
 
     <System.ComponentModel.Description("Titlemark 的位置坐标（离窗体左上角坐标）")> _

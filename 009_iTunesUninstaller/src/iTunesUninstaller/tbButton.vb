@@ -51,10 +51,14 @@ Partial Public Class tbButton
         End Set
     End Property
 
-    Public ReadOnly Property tbSplit() As String
+    Public Property tbSplit() As String
         Get
             Return m_Split.GetString
         End Get
+        Set(ByVal value As String)
+            m_Split = tbSplitStructure.FromString(value)
+            Me.Invalidate()
+        End Set
     End Property
 
     Public Property tbImageMouseLeave() As Image
