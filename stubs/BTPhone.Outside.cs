@@ -1,47 +1,11 @@
-// Stand-ins for outside things that parts 006 and 007 (the BTPhone assembly) call: the phone
-// connection that posts the usage statistics (DeviceConnect: never connected, so nothing is sent),
-// the statistics user info, the USB device table (PpdOperation: knows no device) and the native
-// Bluetooth/audio helper DLL (DllHelper: takes the callbacks and never calls them).
+// Stand-ins for outside things that parts 006 and 007 (the BTPhone assembly) call: the statistics
+// user info (skUserStatInfo: empty), the USB device table (PpdOperation: knows no device), the
+// native Bluetooth/audio helper DLL (DllHelper: takes the callbacks and never calls them), the
+// Java mDNS library (javax.jmdns) and another program's namespace (AppUnion).
 using System;
-using System.IO;
 
 namespace quameVik.CoreModule
 {
-    public class DeviceConnect
-    {
-        private static readonly DeviceConnect mInstance = new DeviceConnect();
-
-        public static DeviceConnect Instance()
-        {
-            return mInstance;
-        }
-
-        public bool IsConnect
-        {
-            get { return false; }
-        }
-
-        public DeviceConnectChannel BbyhbQR5yO
-        {
-            get { return null; }
-        }
-    }
-
-    public class DeviceConnectChannel
-    {
-        public int Port { get; set; }
-
-        public MemoryStream GetXmlData(skActionItem item)
-        {
-            return new MemoryStream();
-        }
-
-        public int PostActionData(MemoryStream data)
-        {
-            return -1;
-        }
-    }
-
     public class skUserStatInfo
     {
         public static readonly skUserStatInfo Instance = new skUserStatInfo();
@@ -69,4 +33,22 @@ namespace quameVik.CoreModule
         {
         }
     }
+}
+
+// The Java mDNS library (JmDNS) that MyAirPlay announces its AirPlay service with: no package
+// serves it for .NET. Only the type names MyAirPlay holds in its fields; it announces nothing.
+namespace javax.jmdns
+{
+    public class JmDNS
+    {
+    }
+
+    public class ServiceInfo
+    {
+    }
+}
+
+// Another program's namespace that MyAirPlay imports and takes nothing from.
+namespace AppUnion
+{
 }

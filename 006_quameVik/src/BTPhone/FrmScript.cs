@@ -7,7 +7,6 @@ using quameVik.Device.Script;
 using quameVik.Forward;
 using quameVik.MuxClient;
 using quameVik.PushBox;
-using quameVik.Screen;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -18,6 +17,7 @@ using System.Text;
 using System.Windows.Forms;
 using System.Linq;
 using System.Threading;
+using BTPhone.Properties;
 
 namespace BTPhone
 {
@@ -287,7 +287,7 @@ namespace BTPhone
         /// Keys for the extra info are fixed, and menu entries are only added for non empty URLs,
         /// so a script without support or buy links gets an empty menu.
         /// </summary>
-        private string GetMenuJson(scActionItem scriptLib)
+        private string GetMenuJson(scActionInfo scriptLib)
         {
             Dictionary<string, string> dicExt = new Dictionary<string, string>();
             dicExt.Add("predate", scriptLib.predate);
@@ -439,7 +439,7 @@ namespace BTPhone
             foreach (scTask script in scripts)
             {
                 tbDataGridViewRow row = new tbDataGridViewRow();
-                row.AddCheckBoxCell(script.name);
+                row.AddCheckBoxCell(script.Name);
                 tbDataCell c = row.AddTextCell(script.state.ToString());
                 c.TextAlignment = skStringAlignment.Center;
                 c.FontColor = Theme.GrayColor;

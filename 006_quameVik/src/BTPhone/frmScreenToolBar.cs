@@ -148,12 +148,12 @@ namespace BTPhone
                     if (isOpen)
                     {
                         if (this.ScreenEventCallBack != null)
-                            this.ScreenEventCallBack(ScreenOperate.TurnOnMicrophon);
+                            this.ScreenEventCallBack(ScreenOperate.ResumeMicrophone);
                     }
                     else
                     {
                         if (this.ScreenEventCallBack != null)
-                            this.ScreenEventCallBack(ScreenOperate.TurnOffMicrophon);
+                            this.ScreenEventCallBack(ScreenOperate.PauseMicrophone);
                     }
                 }
             }
@@ -173,12 +173,12 @@ namespace BTPhone
                     if (isOpen)
                     {
                         if (this.ScreenEventCallBack != null)
-                            this.ScreenEventCallBack(ScreenOperate.TurnOnVoice);
+                            this.ScreenEventCallBack(ScreenOperate.ResumeAudio);
                     }
                     else
                     {
                         if (this.ScreenEventCallBack != null)
-                            this.ScreenEventCallBack(ScreenOperate.TurnOffVoice);
+                            this.ScreenEventCallBack(ScreenOperate.PauseAudio);
                     }
                 }
             }

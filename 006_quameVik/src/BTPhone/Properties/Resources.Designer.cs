@@ -1572,6 +1572,18 @@ namespace BTPhone.Properties {
             }
         }
         
+        internal static byte[] ver_expired {
+            get {
+                return (byte[])new global::System.Resources.ResourceManager(typeof(Resources)).GetObject("ver_expired");
+            }
+        }
+        
+        internal static byte[] ver_ok {
+            get {
+                return (byte[])new global::System.Resources.ResourceManager(typeof(Resources)).GetObject("ver_ok");
+            }
+        }
+        
         static Resources() {
             resourceCache = new global::System.Collections.Generic.Dictionary<string, object>();
         }

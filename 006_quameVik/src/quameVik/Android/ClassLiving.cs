@@ -10,6 +10,7 @@ public class LivingArgs : EventArgs
     public string LivingID;
 
 }
+#if LEFT_OUT // MyLiving: holds LivingClient objects, and LivingClient stays out of the build (README)
 public class MyLiving
 {
 
@@ -73,4 +74,5 @@ public class MyLiving
         }
     }
 }
+#endif
 }

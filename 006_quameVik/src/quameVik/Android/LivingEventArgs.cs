@@ -4,7 +4,7 @@ namespace quameVik.Android
 
     public class LivingEventArgs : EventArgs
     {
-        private LivingStep _step = LivingStep.START___;
+        private LivingStep _step = LivingStep.None;
 
         private string _errMsg = string.Empty;
 

@@ -4,7 +4,7 @@ namespace quameVik.Android
 
     public class MqttParams
     {
-        public MqttMethodType MethodType = MqttMethodType.INVALID;
+        public MqttMethodType MethodType = MqttMethodType.unknown;
         public Dictionary<object, object> Json = null;
         public string JsonString = string.Empty;
         public int MsgID = 0;

@@ -2,6 +2,7 @@ using System.Collections.Generic;
 using System.Runtime.CompilerServices;
 using System.Threading;
 using quameVik.CoreFoundation;
+using RunType = quameVik.CoreModule.RunType;
 using Microsoft.Win32;
 
 namespace quameVik.Android

@@ -6,5 +6,6 @@ namespace quameVik.Android;
 public enum RTCAudioType
 {
 	Microphone = 0,
-	SystemSound = 1
+	SystemSound = 1,
+	Both = 2
 }

@@ -220,7 +220,7 @@ namespace quameVik.Android
         protected DateTimeOffset mConnStartTime = new DateTimeOffset();
         protected RTCMode mMode = RTCMode.Unknow;
         private int mRotate = 0;
-        protected RTCIceState mIceState = RTCIceState.New;
+        protected RTCIceState mIceState = RTCIceState.IceNew;
 
         /// <summary>
         /// The default DateTimeOffset equals DateTimeOffset.MinValue, so a value still equal to
@@ -348,7 +348,7 @@ namespace quameVik.Android
         /// <summary>
         /// The ICE policy defaults to Relay.
         /// </summary>
-        protected RTCIcePolicy mIcePolicy = RTCIcePolicy.Relay;
+        protected RTCIcePolicy mIcePolicy = RTCIcePolicy.RelayOnly;
         public RTCIcePolicy IcePolicy
         { [MethodImpl(MethodImplOptions.NoInlining)]get { return mIcePolicy; } [MethodImpl(MethodImplOptions.NoInlining)]set { mIcePolicy = value; } }
         /// <summary>

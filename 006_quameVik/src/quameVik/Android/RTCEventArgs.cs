@@ -182,6 +182,7 @@ namespace quameVik.Android
         public bool isRemote;
     };
 
+#if LEFT_OUT // RTCStatistics: written against MqttRTCClient, which stays out of the build (README)
     #region RTCStatistics
     public class RTCStatistics
     {
@@ -470,6 +471,7 @@ namespace quameVik.Android
         }
     }
     #endregion RTCStatistics
+#endif
 
     #region RTCTimestamps
     /// <summary>
@@ -531,6 +533,14 @@ namespace quameVik.Android
 
     public class RTCTurn
     {
+        /// <summary>
+        /// A new empty turn (no user, password or urls).
+        /// </summary>
+        public static RTCTurn Default
+        {
+            get { return new RTCTurn(); }
+        }
+
         public string UserName;
         public string Password;
 

@@ -1,10 +1,11 @@
 namespace quameVik.Android;
 
 /// <summary>
-/// Numbering starts at 1, so a zero-initialised RTCMode matches no member.
+/// Unknow is 0, so a zero-initialised RTCMode is Unknow; the modes start at 1.
 /// </summary>
 public enum RTCMode
 {
+	Unknow = 0,
 	Camera = 1,
 	ScreenShare = 2,
 	ScreenViewer = 3,

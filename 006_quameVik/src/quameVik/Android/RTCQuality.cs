@@ -8,5 +8,6 @@ public enum RTCQuality
 	Default = 0,
 	BestQuality = 1,
 	Auto = 2,
-	BestSpeed = 3
+	BestSpeed = 3,
+	UXGA = 4
 }

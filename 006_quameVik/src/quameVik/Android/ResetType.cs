@@ -7,5 +7,6 @@ public enum ResetType
 {
 	Clear = 0,
 	Get = 1,
-	Set = 2
+	Set = 2,
+	AutoResetEvent = 3
 }

@@ -48,7 +48,7 @@ namespace quameVik.CoreModule
     public static class skStreamExtensions
     {
         /// <summary>
-        /// The text between &lt;tag&gt; and &lt;/tag&gt; in the stream's UTF-8 text; empty when
+        /// The text between &lt;tag&gt; and &lt;/tag&gt; in the stream's UTF-8 text; null when
         /// the tag is missing.
         /// </summary>
         public static string GetXmlTagContent(this MemoryStream ms, string tag)
@@ -58,7 +58,7 @@ namespace quameVik.CoreModule
             int end = text.IndexOf("</" + tag + ">");
             if (start < 0 || end < start)
             {
-                return string.Empty;
+                return null;
             }
             start += tag.Length + 2;
             return text.Substring(start, end - start);

@@ -72,7 +72,7 @@ namespace quameVik.CoreModule
     /// <summary>
     /// 脚本动作
     /// </summary>
-    public class scActionItem : EventArgs
+    public partial class scActionItem : EventArgs
     {
 
         public scActionType Key;
@@ -103,7 +103,7 @@ namespace quameVik.CoreModule
     /// <summary>
     /// 脚本动作主体
     /// </summary>
-    public class scActionInfo : EventArgs
+    public partial class scActionInfo : EventArgs
     {
         ///系统版本需求
         public string OSRequire;

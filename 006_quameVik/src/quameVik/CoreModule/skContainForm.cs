@@ -154,6 +154,8 @@ namespace quameVik.CoreModule
                 formClientPoint = (Point)formLocation;
             else
                 formClientPoint = new Point(this.Location.X - (TransparentForm.Width - this.Width) / 2, this.Location.Y - (TransparentForm.Height - this.Height) / 2);
+            // Manual, or Show places the backdrop at the system's default location instead.
+            TransparentForm.StartPosition = FormStartPosition.Manual;
             TransparentForm.Location = formClientPoint;
             TransparentForm.Show();
         }

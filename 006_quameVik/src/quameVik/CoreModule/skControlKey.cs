@@ -457,6 +457,7 @@ namespace quameVik.CoreModule
                                 {
                                     this.mskResizeKeyItem = item1;
                                     this.mskMoveKeyItem = null;
+                                    this.mskIsResizing = true;
 
                                     // Mouse-key items overlap, so the grabbed item is moved to the
                                     // end of the list. OnPaint draws in list order, so this puts
@@ -501,6 +502,7 @@ namespace quameVik.CoreModule
                             mskResizeKeyItem = null;
                             mskMoveKeyItem = mskMoveKeyItemTemp;
                             moveStartPoint = e.Location;
+                            mskIsMoving = true;
 
                             if (this.skKeyType == skKeyType.GameMouseKey && skIsUseAssembly == false) 
                             {
@@ -570,6 +572,16 @@ namespace quameVik.CoreModule
 
             if (mskShowKeys)
             {
+                // A press on an item's body drags it with the pointer.
+                if (this.mskIsMoving && this.mskMoveKeyItem != null)
+                {
+                    Rectangle rect = this.mskMoveKeyItem.KeyRect;
+                    rect.Offset(e.X - this.moveStartPoint.X, e.Y - this.moveStartPoint.Y);
+                    this.mskMoveKeyItem.KeyRect = rect;
+                    this.moveStartPoint = e.Location;
+                    this.Refresh();
+                    return;
+                }
                 if (this.mskIsResizing == false)
                 {
                     if (this.mskListKeyItem != null)
@@ -849,6 +861,7 @@ namespace quameVik.CoreModule
                 base.OnMouseUp(new MouseEventArgs(e.Button, 1, e.X, e.Y, e.Delta));
             }
             this.mskIsResizing = false;
+            this.mskIsMoving = false;
         }
         #endregion
 

@@ -9,6 +9,7 @@ namespace quameVik.CoreModule
     {
         public string ModelName;
         public string Manufacturer;
+        public string Name;
     }
 
     /// <summary>

@@ -119,6 +119,20 @@ namespace quameVik.CoreModule
             Invalidate();
         }
 
+        protected override void OnGotFocus(EventArgs e)
+        {
+            mFocused = true;
+            base.OnGotFocus(e);
+            Invalidate();
+        }
+
+        protected override void OnLostFocus(EventArgs e)
+        {
+            mFocused = false;
+            base.OnLostFocus(e);
+            Invalidate();
+        }
+
         protected override void OnPaint(PaintEventArgs e)
         {
             if (!Visible)
@@ -180,7 +194,11 @@ namespace quameVik.CoreModule
         protected Color HoverColor = Color.FromArgb(0, 122, 255);
         protected int ColorAlpha = 128;
         protected DateTime mskRecordTime;
-        protected Regex mskMaxRegX = new Regex("^$");
+        /// <summary>
+        /// Original keys that a bound key item may not keep; by default none (the pattern never
+        /// matches).
+        /// </summary>
+        protected Regex mskMaxRegX = new Regex("(?!)");
         protected List<skKeyItem> mListErrorKeyItem;
 
         public bool skAutomatic { get; set; }

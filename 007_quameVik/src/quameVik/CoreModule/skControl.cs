@@ -597,6 +597,7 @@ namespace quameVik.CoreModule
         }
         protected override void OnMouseMove(MouseEventArgs e)
         {
+            base.OnMouseMove(e);
             // When the control cannot act or the mouse is outside it, the hover state is reset and
             // movement is ignored.
             if (!this.CheckEnable())
@@ -615,6 +616,7 @@ namespace quameVik.CoreModule
         }
         protected override void OnMouseDown(MouseEventArgs e)
         {
+            base.OnMouseDown(e);
             if (!this.CheckEnable())
             {
                 return;
@@ -624,6 +626,7 @@ namespace quameVik.CoreModule
         }
         protected override void OnMouseUp(MouseEventArgs e)
         {
+            base.OnMouseUp(e);
             // A release is ignored when the pointer is outside the control, so mIsMouseDown can
             // stay set until CheckMouseLeave clears it.
             if (!this.CheckEnable())

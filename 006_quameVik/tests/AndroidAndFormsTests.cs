@@ -1,0 +1,101 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using quameVik.Android;
+using quameVik.CoreFoundation;
+using Xunit;
+
+namespace BTPhone.Tests
+{
+    /// The jobs of 006's Android folder (MySetting, MyLog, MyTouch, MyReset) and the screen toolbar.
+    public class AndroidAndFormsTests
+    {
+        [Fact]
+        public void MySetting_KeepsTrustedDevicesAndTheLastThreeShareCodesInTheirJsonFiles()
+        {
+            Directory.CreateDirectory(Folder.DocumentFolder);   // the user's documents folder of the program
+            string id = Guid.NewGuid().ToString();
+            MySetting.TrustDevicesAdd(id, "phone");
+            MySetting.TrustDevicesAdd(id, "renamed");   // a known id keeps its entry
+            Assert.Equal("phone", MySetting.GetDeviceConfig().Single(t => t.UniqueId == id).Name);
+            MySetting.TrustDevicesRemove(id);
+            Assert.DoesNotContain(MySetting.GetDeviceConfig(), t => t.UniqueId == id);
+
+            foreach (string code in new[] { "A", "B", "C", "D", "B" })
+                MySetting.HistroyDevicesAdd(code + id, code);
+            Assert.Equal(new[] { "B", "D", "C" }, MySetting.GetHistroyConfig().Select(h => h.Name));
+            foreach (string code in new[] { "B", "D", "C" })
+                MySetting.HistroyDevicesRemove(code + id);
+        }
+
+        [Fact]
+        public void MyLog_WritesLinesOnlyWhenTestModeIsOff()
+        {
+            string file = Path.Combine(Folder.AppFolder, "Log", MyLog.FileNameAll);
+            MyLog.IsTestMode = true;
+            MyLog.Log("hidden");
+            Assert.True(!File.Exists(file) || !File.ReadAllText(file).Contains(MyLog.EncryptString("hidden")));
+
+            MyLog.IsTestMode = false;
+            MyLog.Log("shown");
+            MyLog.IsTestMode = true;
+            Assert.Contains(MyLog.EncryptString("shown"), File.ReadAllLines(file));
+        }
+
+        [Fact]
+        public void MyTouch_BuildsTheNineBytePacket()
+        {
+            Assert.Equal(new byte[] { 0, 0, 5, 3, 6, 1, 2, 3, 4 }, MyTouch.GetTouch((skTouchType)3, 0x01020304));
+        }
+
+        [Fact]
+        public void MyReset_ReleasesTheWaiterOfItsNameOnly()
+        {
+            new Thread(() => { Thread.Sleep(100); MyReset.Set("job", "a"); }).Start();
+            Assert.True(MyReset.WaitOne("job", "a", 5));
+            Assert.False(MyReset.WaitOne("job", "b", 0.2));
+        }
+
+        static void Raise(Control control, string method, EventArgs e)
+        {
+            typeof(Control).GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(control, new object[] { e });
+        }
+
+        [Fact]
+        public void ScreenToolBar_ShowsHidesDragsAndRaisesTheMicrophoneAndVoiceOperations()
+        {
+            using (frmScreenToolBar bar = new frmScreenToolBar())
+            {
+                List<ScreenOperate> raised = new List<ScreenOperate>();
+                bar.ScreenEventCallBack += raised.Add;
+                bar.Location = new System.Drawing.Point(100, 100);
+                bar.ShowBar();
+                Assert.True(bar.Visible && bar.TopMost);
+
+                Control handle = bar.Controls.Find("btnToolbar", true).Single();
+                Raise(handle, "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+                Raise(handle, "OnMouseMove", new MouseEventArgs(MouseButtons.Left, 0, 25, 15, 0));
+                Raise(handle, "OnMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 25, 15, 0));
+                Raise(handle, "OnMouseMove", new MouseEventArgs(MouseButtons.None, 0, 60, 60, 0));
+                Assert.Equal(new System.Drawing.Point(120, 110), bar.Location);
+
+                ((quameVik.CoreModule.skButton)bar.Controls.Find("btnMicrophone", true).Single()).PerformClick();
+                ((quameVik.CoreModule.skButton)bar.Controls.Find("btnMicrophone", true).Single()).PerformClick();
+                bar.VoiceStatusHandle(true, false);   // the phone's own state: no command back
+                bar.VoiceStatusHandle(true);          // no change: no command
+                ((quameVik.CoreModule.skButton)bar.Controls.Find("btnVoice", true).Single()).PerformClick();
+                Assert.Equal(new[] { ScreenOperate.ResumeMicrophone, ScreenOperate.PauseMicrophone, ScreenOperate.PauseAudio }, raised.ToArray());
+
+                int right = Screen.PrimaryScreen.Bounds.Width;
+                bar.Location = new System.Drawing.Point(right - 5, 50);
+                bar.HideBar();
+                Assert.False(bar.Visible);
+                Assert.Equal(right - bar.Width - 10, bar.Location.X);
+            }
+        }
+    }
+}
