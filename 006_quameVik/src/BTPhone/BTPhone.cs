@@ -350,7 +350,7 @@ namespace BTPhone
     /// The tray-resident main form. It owns the notify icon, its context menu, a timer, a websocket
     /// and a worker thread, and its static members give other windows access to app-wide state.
     /// </summary>
-    public class ProcForm : skForm
+    public partial class ProcForm : skForm
     {
         /// <summary>
         /// Static state is shared by every ProcForm instance and outlives any single form.
@@ -416,14 +416,23 @@ namespace BTPhone
 
         public ProcForm()
         {
+            InitializeComponent();
+            mCurrentNotifyIcon = NotifyIcon;
         }
 
         protected override void OnLoad(EventArgs e)
         {
+            base.OnLoad(e);
         }
 
+        /// <summary>
+        /// The tray form hides itself; the program's main window is shown in its place.
+        /// </summary>
         protected override void OnShown(EventArgs e)
         {
+            base.OnShown(e);
+            Hide();
+            new MainForm().Show();
         }
 
         private void OnTimerElapsed(object sender, System.Timers.ElapsedEventArgs e)
@@ -471,6 +480,20 @@ namespace BTPhone
         /// </summary>
         public static bool ExitApp(bool isRestart = false)
         {
+            if (mCurrentNotifyIcon != null)
+            {
+                mCurrentNotifyIcon.Visible = false;
+            }
+            // The running copy's socket is given up first, so that a restarted copy can take it.
+            Program.InstanceListener?.Stop();
+            if (isRestart)
+            {
+                Application.Restart();
+            }
+            else
+            {
+                Application.Exit();
+            }
             return true;
         }
 
@@ -528,6 +551,7 @@ namespace BTPhone
         /// </summary>
         protected override void WndProc(ref Message m)
         {
+            base.WndProc(ref m);
         }
 
         private void HandleClick6(object sender, EventArgs e)
@@ -572,10 +596,30 @@ namespace BTPhone
 
         protected override void Dispose(bool disposing)
         {
+            if (disposing && components != null)
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
         }
 
         private void InitializeComponent()
         {
+            this.components = new Container();
+            this.NotifyIcon = new NotifyIcon(this.components);
+            this.cmsBottom = new skContextMenuStrip();
+            this.cmsBottom.Items.AddRange(new ToolStripItem[] {
+                this.tsmiItem1 = new ToolStripMenuItem("tsmiItem1"), this.tsmiFeedback = new ToolStripMenuItem("tsmiFeedback"),
+                this.tsmiItem2 = new ToolStripMenuItem("tsmiItem2"), this.tsmiItem3 = new ToolStripMenuItem("tsmiItem3"),
+                this.tsmiItem4 = new ToolStripMenuItem("tsmiItem4"), this.tsmiItem5 = new ToolStripMenuItem("tsmiItem5"),
+                this.tsmiItem6 = new ToolStripMenuItem("tsmiItem6"), this.tsmiItem7 = new ToolStripMenuItem("tsmiItem7"),
+                this.tsmiItem8 = new ToolStripMenuItem("tsmiItem8"), this.tsmiItem9 = new ToolStripMenuItem("tsmiItem9"),
+                this.tsmiItem10 = new ToolStripMenuItem("tsmiItem10"), this.tsmiItem11 = new ToolStripMenuItem("tsmiItem11"),
+                this.tsmiItem12 = new ToolStripMenuItem("tsmiItem12"), this.tsmiItem13 = new ToolStripMenuItem("tsmiItem13"),
+                this.tsmiItem14 = new ToolStripMenuItem("tsmiItem14")});
+            this.NotifyIcon.ContextMenuStrip = this.cmsBottom;
+            this.NotifyIcon.Icon = this.Icon;
+            this.NotifyIcon.Visible = true;
         }
 
         private void RunStartupWork()
@@ -593,11 +637,28 @@ namespace BTPhone
         private const string InstanceMessageText = "";
 
         /// <summary>
-        /// A true result sends Main down the signal-and-exit path.
+        /// The running copy's socket (CheckRunningInstance); held until ExitApp or the end of the process.
+        /// </summary>
+        internal static System.Net.Sockets.TcpListener InstanceListener;
+
+        /// <summary>
+        /// A true result sends Main down the signal-and-exit path. Under Mono a named mutex, the
+        /// process list and window messages do not reach another process, so the running copy
+        /// listens on 127.0.0.1 at a port made from exePath, which a second copy cannot take.
         /// </summary>
         public static bool CheckRunningInstance(string exePath)
         {
-            return true;
+            var listener = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 20000 + (exePath.GetHashCode() & 0x1FFF));
+            try
+            {
+                listener.Start();
+            }
+            catch (System.Net.Sockets.SocketException)
+            {
+                return true;
+            }
+            InstanceListener = listener;
+            return false;
         }
 
         /// <summary>
