@@ -19,5 +19,6 @@ Partial Friend Class MyApplication
 
 	<Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
 	Protected Overrides Sub OnCreateMainForm()
+		Me.MainForm = My.Forms.FlashProcForm
 	End Sub
 End Class

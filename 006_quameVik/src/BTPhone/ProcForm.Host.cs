@@ -1,4 +1,4 @@
-using System.Linq;
+using System;
 using System.Windows.Forms;
 
 namespace BTPhone
@@ -9,12 +9,21 @@ namespace BTPhone
     /// </summary>
     public partial class ProcForm
     {
+        private static ProcForm mInstance;
+
         /// <summary>
-        /// The running tray form (the open ProcForm); null when none is open.
+        /// The running tray form: the last ProcForm whose window was made and that is not yet
+        /// disposed; null when there is none.
         /// </summary>
         public static ProcForm Instance()
         {
-            return Application.OpenForms.OfType<ProcForm>().FirstOrDefault();
+            return mInstance != null && !mInstance.IsDisposed ? mInstance : null;
+        }
+
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            base.OnHandleCreated(e);
+            mInstance = this;
         }
 
         /// <summary>
