@@ -20,8 +20,9 @@ Public Class StartTests
         ' Once started: the tray form (the main form) has hidden itself and opened the main window.
         Dim afterStart As New System.Windows.Forms.Timer With {.Interval = 500}
         AddHandler afterStart.Tick, Sub()
+                                        Dim tray As FlashProcForm = Application.OpenForms.OfType(Of FlashProcForm)().SingleOrDefault()
+                                        If tray Is Nothing OrElse MainForm.Instance Is Nothing Then Return
                                         afterStart.Stop()
-                                        Dim tray As FlashProcForm = Application.OpenForms.OfType(Of FlashProcForm)().Single()
                                         If Not tray.Visible AndAlso MainForm.Instance.Visible Then result = "shown"
                                         tray.Close()
                                     End Sub
