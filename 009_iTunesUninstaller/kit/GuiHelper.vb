@@ -7,6 +7,26 @@ Namespace quameVik.Components
     Public NotInheritable Class GuiHelper
 
         ''' <summary>
+        ''' The TextRenderer flags that place text by the alignment (left and top need none).
+        ''' </summary>
+        Public Shared Function GetAlignmentFlags(ByVal align As ContentAlignment) As TextFormatFlags
+            Dim flags As TextFormatFlags = TextFormatFlags.Default
+            Select Case align
+                Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
+                    flags = flags Or TextFormatFlags.HorizontalCenter
+                Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
+                    flags = flags Or TextFormatFlags.Right
+            End Select
+            Select Case align
+                Case ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight
+                    flags = flags Or TextFormatFlags.VerticalCenter
+                Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight
+                    flags = flags Or TextFormatFlags.Bottom
+            End Select
+            Return flags
+        End Function
+
+        ''' <summary>
         ''' Where an image of imgSize goes in rect for the alignment. location is the distance from the
         ''' aligned side(s), or the shift from the centre: a 20x10 image at BottomRight, location (5,5),
         ''' in (0,0,300,200) goes to (275,185).

@@ -145,19 +145,7 @@ Partial Public Class tbButton
     Private Function GetTextFlags(ByVal align As ContentAlignment) As TextFormatFlags
         Dim flags As TextFormatFlags = TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix
         If m_EndEllipsis Then flags = flags Or TextFormatFlags.EndEllipsis
-        Select Case align
-            Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
-                flags = flags Or TextFormatFlags.HorizontalCenter
-            Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
-                flags = flags Or TextFormatFlags.Right
-        End Select
-        Select Case align
-            Case ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight
-                flags = flags Or TextFormatFlags.VerticalCenter
-            Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight
-                flags = flags Or TextFormatFlags.Bottom
-        End Select
-        Return flags
+        Return flags Or GuiHelper.GetAlignmentFlags(align)
     End Function
 
 End Class

@@ -179,18 +179,7 @@ Public Class tbLabel
         End If
         Dim flags As TextFormatFlags = TextFormatFlags.WordBreak Or TextFormatFlags.NoPrefix
         If AutoEllipsis Then flags = flags Or TextFormatFlags.EndEllipsis
-        Select Case TextAlign
-            Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
-                flags = flags Or TextFormatFlags.HorizontalCenter
-            Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
-                flags = flags Or TextFormatFlags.Right
-        End Select
-        Select Case TextAlign
-            Case ContentAlignment.MiddleLeft, ContentAlignment.MiddleCenter, ContentAlignment.MiddleRight
-                flags = flags Or TextFormatFlags.VerticalCenter
-            Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight
-                flags = flags Or TextFormatFlags.Bottom
-        End Select
+        flags = flags Or GuiHelper.GetAlignmentFlags(TextAlign)
         If m_Shadow Then
             Dim shadowRect As Rectangle = textRect
             shadowRect.Offset(m_ShadowOffset)
