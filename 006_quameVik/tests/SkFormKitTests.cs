@@ -13,8 +13,8 @@ namespace BTPhone.Tests
     {
         class TestForm : skForm
         {
-            public bool ControlsInited;
-            protected override void InitControls() { ControlsInited = true; }
+            public int ControlsInited;
+            protected override void InitControls() { ControlsInited++; }
             public void Send(int msg, int wParam, int x, int y)
             {
                 Message m = Message.Create(Handle, msg, (IntPtr)wParam, (IntPtr)((y << 16) | (x & 0xFFFF)));
@@ -60,13 +60,16 @@ namespace BTPhone.Tests
         [Fact]
         public void FormLoadsAndMovesAndResizesFromMouseMessages()
         {
+            Exception thrown = null;
+            System.Threading.ThreadExceptionEventHandler onThrown = (s, e) => thrown = e.Exception;
+            Application.ThreadException += onThrown;
             using (TestForm form = new TestForm { StartPosition = FormStartPosition.Manual, Location = new Point(100, 100), Size = new Size(300, 200) })
             {
                 WinMsg raised = null;
                 form.WinMsg += (s, e) => { if (e.m.Msg == WindowMessages.gvSysComand) raised = e; };
                 form.Show();
                 Pump(200);
-                Assert.True(form.ControlsInited);
+                Assert.Equal(1, form.ControlsInited);
                 Assert.Equal(FormBorderStyle.None, form.FormBorderStyle);
                 Assert.False(form.ShowInTaskbar);
 
@@ -85,7 +88,13 @@ namespace BTPhone.Tests
                 Assert.Equal(WM_NCHITTEST.HTLEFT, form.LastResult);
                 form.Send(WindowMessages.gvWmNcHitTest, 0, form.Left + 150, form.Top + 100);
                 Assert.Equal(WM_NCHITTEST.HTCLIENT, form.LastResult);
+
+                // Closed, it leaves no window of its own behind to be painted.
+                form.Close();
+                Pump(300);
             }
+            Application.ThreadException -= onThrown;
+            Assert.Null(thrown);
         }
 
         [Fact]

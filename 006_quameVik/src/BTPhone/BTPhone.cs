@@ -607,6 +607,9 @@ namespace BTPhone
         {
             this.components = new Container();
             this.NotifyIcon = new NotifyIcon(this.components);
+            // Mono's NotifyIcon(IContainer) does not join the container (.NET's does, and takes
+            // this Add as done), so Dispose would leave the icon to a finalizer after the exit.
+            this.components.Add(this.NotifyIcon);
             this.cmsBottom = new skContextMenuStrip();
             this.cmsBottom.Items.AddRange(new ToolStripItem[] {
                 this.tsmiItem1 = new ToolStripMenuItem("tsmiItem1"), this.tsmiFeedback = new ToolStripMenuItem("tsmiFeedback"),

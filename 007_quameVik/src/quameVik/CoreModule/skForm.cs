@@ -25,6 +25,16 @@ namespace quameVik.CoreModule
 		{
 			MyFont.Init();
 		}
+		/// <summary>
+		/// Borderless and out of the taskbar before the window exists, as LoadForm sets them: a
+		/// change to ShowInTaskbar on a window that exists makes the window again (under Mono in
+		/// OnLoad, which then runs LoadForm twice and leaves the first window on the screen).
+		/// </summary>
+		public skForm()
+		{
+			FormBorderStyle = FormBorderStyle.None;
+			ShowInTaskbar = false;
+		}
 		public static void ReplaceFont(Control ctl)
 		{
 			
