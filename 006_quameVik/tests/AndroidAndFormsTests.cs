@@ -40,10 +40,30 @@ namespace BTPhone.Tests
             MyLog.Log("hidden");
             Assert.True(!File.Exists(file) || !File.ReadAllText(file).Contains(MyLog.EncryptString("hidden")));
 
+            // Messages of this run: 5 from one caller, one after another, then 25 from each of two
+            // threads at once. No call may block, and each caller's lines reach the file in order.
+            string run = Guid.NewGuid().ToString("N");
+            List<string>[] callers = new[] { "shown", "a", "b" }.Select(c => Enumerable.Range(0, c == "shown" ? 5 : 25).Select(i => c + run + i).ToList()).ToArray();
+            Func<List<string>, Thread> start = list => { Thread t = new Thread(() => list.ForEach(m => MyLog.Log(m))) { IsBackground = true }; t.Start(); return t; };
             MyLog.IsTestMode = false;
-            MyLog.Log("shown");
-            MyLog.IsTestMode = true;
-            Assert.Contains(MyLog.EncryptString("shown"), File.ReadAllLines(file));
+            try
+            {
+                Assert.True(start(callers[0]).Join(10000), "one caller blocked");
+                Assert.True(callers.Skip(1).Select(start).ToList().All(t => t.Join(10000)), "two callers blocked");
+            }
+            finally { MyLog.IsTestMode = true; }
+            // Read once the writer thread has been idle for a second: under Mono a reader's open
+            // handle can make the writer's next append fail, and that line is lost.
+            file = Path.Combine(Folder.AppFolder, "Log", MyLog.ListFileName.Last());
+            long size = -1;
+            for (int i = 0; i < 30 && new FileInfo(file).Length != size; i++)
+            {
+                size = new FileInfo(file).Length;
+                Thread.Sleep(1000);
+            }
+            string[] lines = File.ReadAllLines(file);
+            foreach (List<string> list in callers)
+                Assert.Equal(list.Select(MyLog.EncryptString), lines.Intersect(list.Select(MyLog.EncryptString)));
         }
 
         [Fact]

@@ -222,19 +222,13 @@ public class LogEventArgs : EventArgs
                         c = queueFile.Dequeue();
                     }
                     else
-                    {
-                        // Until the first backlog has drained, it waits at most 0.2 s so it
-                        // notices the empty queue; after that it blocks until Log signals a new
-                        // entry.
                         ResetDataCenter.Reset(ResetType.AutoResetEvent, nameof(MyLog));
-                        if (isOk)
-                        {
-                            ResetDataCenter.WaitOne(ResetType.AutoResetEvent, nameof(MyLog));
-                        }
-                        else
-                            ResetDataCenter.WaitOne(ResetType.AutoResetEvent, nameof(MyLog), 0.2);
-                    }
                 }
+                // With the queue empty it waits outside the lock, so Log can queue and signal (a
+                // signal after the Reset above is kept): at most 0.2 s until the first backlog has
+                // drained, so it notices the empty queue; after that until Log signals.
+                if (c == null)
+                    ResetDataCenter.WaitOne(ResetType.AutoResetEvent, nameof(MyLog), isOk ? 0 : 0.2);
                 if (c != null)
                     AddLogFile(c);
                 else if (isDling && !isOk)
