@@ -157,9 +157,34 @@ namespace BTPhone.Tests
 
         static string Settings { get { return Path.Combine(Folder.AppFolder, "settings.ini"); } }
 
+        // On a fresh profile: a domain of its own whose Documents folder (Folder.DocumentFolder,
+        // "<profile>\<AppName>\", the profile being HOME under Mono) is not there yet.
+        static void QueueOnAFreshProfile()
+        {
+            string profile = Path.Combine(Path.GetTempPath(), "profile-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(profile);
+            typeof(Folder).GetField("mDocFolder", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, profile + "\\" + Folder.AppName + "\\");
+            try
+            {
+                skActionHelper helper = skActionHelper.Instance(RunType.Dev2);
+                helper.AddList(new[] { "one", "two", "three" }.Select(key => new skActionItem { ActionKey = key }).ToList());
+                helper.GetOrAddOrDel(0, null, null);
+                AppDomain.CurrentDomain.SetData("rows", System.Xml.Linq.XDocument.Load(skPathHelper.ActionPath).Root.Elements().Count());
+            }
+            finally { Directory.Delete(profile, true); }
+        }
+
         [Fact]
         public void UsageQueueIsKeptInItsXmlFileAndPostedToTheSetAddress()
         {
+            AppDomain fresh = AppDomain.CreateDomain("fresh profile", null, AppDomain.CurrentDomain.SetupInformation);
+            try
+            {
+                fresh.DoCallBack(QueueOnAFreshProfile);
+                Assert.Equal(3, fresh.GetData("rows"));
+            }
+            finally { AppDomain.Unload(fresh); }
+
             File.Delete(skPathHelper.ActionPath);
             File.Delete(Settings);
             // The queue: what is added is written to the XML file, read back by a new helper and
