@@ -66,16 +66,27 @@ Public Class cytaNoTests
         File.Delete(marker)
 
         Dim quiet As String = "quiet " & Guid.NewGuid().ToString()
+        Dim device As String = "deviceId " & Guid.NewGuid().ToString() & " "
+        Dim runMode As Reflection.FieldInfo = GetType(WorkspaceManager).GetField("mRunType", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim mode As Object = runMode.GetValue(Nothing)
         Global.quameVik.CoreFoundation.Common.Log(quiet)
         Try
             File.WriteAllText(marker, "")
             Global.quameVik.CoreFoundation.Common.Log("loud line")
+            ' GarroVik mode: a device line is cut just after the start of its "UsbHostHook device"
+            ' marker; one without the marker is dropped.
+            runMode.SetValue(Nothing, Global.quameVik.CoreFoundation.RunType.GarroVik)
+            Global.quameVik.CoreFoundation.Common.Log(device & "UsbHostHook device serial 42")
+            Global.quameVik.CoreFoundation.Common.Log(device & "adbhelper connected")
         Finally
+            runMode.SetValue(Nothing, mode)
             File.Delete(marker)
         End Try
         Dim logged As String = String.Join("|", Directory.GetFiles(logs).Select(Function(f) File.ReadAllText(f)))
         Assert.Contains("loud line", logged)
         Assert.DoesNotContain(quiet, logged)
+        Assert.Contains(device & "U", Directory.GetFiles(logs).SelectMany(Function(f) File.ReadAllLines(f)))
+        Assert.DoesNotContain(device & "adbhelper", logged)
 
         Dim failure As String = "failure " & Guid.NewGuid().ToString()
         Global.quameVik.CoreFoundation.Common.LogException(failure, "Title")

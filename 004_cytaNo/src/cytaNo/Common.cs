@@ -54,10 +54,9 @@ namespace quameVik.CoreFoundation
                     lower.Contains("adbhelper") || lower.Contains("deviceid") || 
                     lower.Contains("adp") || lower.Contains("deviceid"))
                 {
-                    string title = "UsbHostHook device";
+                    // The marker "UsbHostHook device" is searched in lower case, as the text is.
+                    string title = "usbhosthook device";
                     int index = lower.IndexOf(title);
-                    // The marker is lowercased-searched with mixed-case text, so IndexOf on lower
-                    // can only match if the lowercase text contains it exactly as written.
                     if (index < 0 || index > text.Length - 2)
                     {
                         return;
