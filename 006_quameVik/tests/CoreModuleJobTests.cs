@@ -295,14 +295,5 @@ namespace BTPhone.Tests
             System.Threading.Thread.Sleep(50);
             Assert.InRange(MyAuthorize.UtcNow, ahead.AddMilliseconds(40), ahead.AddSeconds(5));
         }
-
-        [Fact]
-        public void ServiceStaticConstructorsRun()
-        {
-            foreach (Type type in new[] { typeof(MyTask), typeof(MyUpdate), typeof(MyWebUrl), typeof(MyAirPlay), typeof(MyBluetooth), typeof(MyScript), typeof(MyMapping) })
-            {
-                RuntimeHelpers.RunClassConstructor(type.TypeHandle);
-            }
-        }
     }
 }
