@@ -104,8 +104,9 @@ namespace BTPhone.Tests
                 Guide guide = new Guide { Size = new Size(300, 300), PictureSize = new Size(200, 150) };
                 host.Controls.Add(guide);
                 host.Show();
-                guide.SetListImage(new List<Image> { Filled(10, 10, Color.Black), Filled(10, 10, Color.Black), Filled(10, 10, Color.Black) });
-                guide.UpdateUI();
+                List<Image> images = new List<Image> { Filled(200, 150, Color.Blue), Filled(200, 150, Color.Yellow), Filled(200, 150, Color.Magenta) };
+                guide.SetListImage(images);
+                Assert.Same(images[0], guide.picImage.Image);
                 int changes = 0;
                 guide.SelectChanged += (s, e) => changes++;
 
@@ -114,14 +115,18 @@ namespace BTPhone.Tests
                 Assert.Equal(Color.Red.ToArgb(), bmp.GetPixel(104, 158).ToArgb());
                 Assert.Equal(Color.Green.ToArgb(), bmp.GetPixel(148, 166).ToArgb());
 
+                // Each step shows the picture at the new index.
                 guide.btnNext.PerformClick();
                 Assert.Equal(1, guide.CurrentIndex);
+                Assert.Same(images[1], guide.picImage.Image);
                 guide.btnPrev.PerformClick();
                 guide.btnPrev.PerformClick();
                 Assert.Equal(2, guide.CurrentIndex);
+                Assert.Same(images[2], guide.picImage.Image);
                 Assert.Equal(2, changes);
                 guide.ClickAt(new Point(104, 158));
                 Assert.Equal(0, guide.CurrentIndex);
+                Assert.Equal(Color.Blue.ToArgb(), Paint(guide.picImage).GetPixel(100, 75).ToArgb());
             }
         }
 

@@ -124,9 +124,9 @@ namespace quameVik.CoreModule
                 else if (value == mSelectIndex || value >= 0 && value < Count && value != mSelectIndex);
                 else if (value >= 0 && value == Count) mSelectIndex = 0;
                 else if (value < 0 && Count - 1 > 0) mSelectIndex = Count - 1;
-                // Re-runs hit testing at a fixed point (0,0) so the hover index matches the
-                // current dot rectangles. The dot rectangles are rebuilt only in UpdateUI, not
-                // here.
+                // Redraws the picture and the dots for the index, then re-runs hit testing at a
+                // fixed point (0,0) so the hover index matches the new dot rectangles.
+                UpdateUI();
                 OnMouseMove(new MouseEventArgs(MouseButtons.None, 0, 0, 0, 0));
                 Invalidate();
                 Update();
@@ -407,6 +407,7 @@ namespace quameVik.CoreModule
                 // UpdateUI.
                 picImage.Location = new Point(mPictureLocation.X + (mPictureSize.Width - picImage.Width) / 2, mPictureLocation.Y);
                 picImage.Size = mPictureSize;
+                picImage.Image = m_listImage[mSelectIndex];
             }
 
             //绘制点
