@@ -176,6 +176,18 @@ namespace BTPhone.Tests
                 panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
                 Assert.True(HasColor(bmp, new Rectangle(0, 50, 100, 50), c => c.R > 180 && c.G < 100 && c.B < 100));
 
+                // The separator after the first item sits in the gap before the second, across and down.
+                Bitmap split = new Bitmap(5, 5);
+                using (Graphics g = Graphics.FromImage(split)) g.Clear(Color.Blue);
+                panel.skSplitImage = split;
+                panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(62, 2).ToArgb());
+                panel.skFlowDirection = FlowDirection.TopDown;
+                panel.AutoLayout();
+                Assert.Equal(new Point(0, 40 + panel.skMarginItem), second.Location);
+                panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(2, 52).ToArgb());
+
                 Bitmap icon = new Bitmap(20, 20);
                 using (Graphics g = Graphics.FromImage(icon)) g.Clear(Color.Blue);
                 skFlowLayoutPanel empty = new skFlowLayoutPanel { Size = new Size(300, 100), BackColor = Color.White, skShowNoData = true, skNoDataImage = icon, skNoDataText = "Nothing here", skNoDataTextColor = Color.Red, skNoDataTextFont = new Font(FontFamily.GenericSansSerif, 10f) };

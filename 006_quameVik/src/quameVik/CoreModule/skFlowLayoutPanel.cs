@@ -679,7 +679,7 @@ namespace quameVik.CoreModule
                                     if (i != 0) //得到x
                                     {
                                         ControlInfo info = skControlsInfoList[i - 1];
-                                        toRect = new Rectangle((info.Point_top_right_add_mMarginItem.X + mMarginItem) - ((mMarginItem - mSplitImage.Width) / 2) + mSplitImageOffset.X, info.Point_top_right_add_mMarginItem.Y, mSplitImage.Width, mSplitImage.Height);
+                                        toRect = new Rectangle(info.Point_top_right_add_mMarginItem.X - ((mMarginItem - mSplitImage.Width) / 2) + mSplitImageOffset.X, info.Point_top_right_add_mMarginItem.Y, mSplitImage.Width, mSplitImage.Height);
                                     }
                                     e.Graphics.DrawImage(ResizeImage(mSplitImage, toRect), toRect);
                                 }
@@ -709,7 +709,7 @@ namespace quameVik.CoreModule
                                     if (i != 0) //得到y
                                     {
                                         ControlInfo info = skControlsInfoList[i - 1];
-                                        toRect3 = new Rectangle(info.Point_top_right_add_mMarginItem.X, info.Point_top_right_add_mMarginItem.Y + mMarginItem - ((mMarginItem - mSplitImage.Height) / 2) + mSplitImageOffset.Y, mSplitImage.Width, mSplitImage.Height);
+                                        toRect3 = new Rectangle(info.Point_top_right_add_mMarginItem.X, info.Point_top_right_add_mMarginItem.Y - ((mMarginItem - mSplitImage.Height) / 2) + mSplitImageOffset.Y, mSplitImage.Width, mSplitImage.Height);
                                     }
                                     e.Graphics.DrawImage(ResizeImage(mSplitImage, toRect3), toRect3);
                                 }
