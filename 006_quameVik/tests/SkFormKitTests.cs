@@ -98,14 +98,29 @@ namespace BTPhone.Tests
                 host.Show();
                 label.Text = "Read the help page";
                 label.AddSpecial("help", label.Font, Color.Blue);
+                label.AddSpecial("Read", label.Font, Color.Blue);
                 skItemInfo clicked = null;
                 label.ItemClick += (s, e) => clicked = e;
 
                 label.Click(new Point(2, 2));
                 Assert.Null(clicked);
-                Rectangle region = label.GetItemFirst("help").Region;
-                label.Click(new Point(region.X + region.Width / 2, region.Y + region.Height / 2));
-                Assert.Equal("help", clicked.Key);
+                // The words as drawn: inked columns, parted where more than 4 columns lie between.
+                Bitmap bmp = new Bitmap(label.Width, label.Height);
+                label.DrawToBitmap(bmp, new Rectangle(Point.Empty, label.Size));
+                int[] ink = Enumerable.Range(0, bmp.Width).Where(x => Enumerable.Range(0, bmp.Height).Any(y => bmp.GetPixel(x, y).R < 128)).ToArray();
+                int[] starts = ink.Where((x, i) => i == 0 || x - ink[i - 1] > 4).ToArray();
+                int[] ends = ink.Where((x, i) => i == ink.Length - 1 || ink[i + 1] - x > 4).ToArray();
+                // A click on the first or last inked column of a special raises it; one midway to
+                // the next word does not.
+                foreach (int word in new[] { 0, 2 })
+                {
+                    foreach (int x in new[] { starts[word], ends[word], (ends[word] + starts[word + 1] + 1) / 2 })
+                    {
+                        clicked = null;
+                        label.Click(new Point(x, 7));
+                        Assert.Equal(x > ends[word] ? null : word == 0 ? "Read" : "help", clicked?.Key);
+                    }
+                }
             }
         }
 

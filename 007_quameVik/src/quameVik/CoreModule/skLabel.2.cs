@@ -76,6 +76,9 @@ namespace quameVik.CoreModule
             int left = (int)((mMarginHorizontal) / 2f);
             int top = (int)((mMarginVertical) / 2f);
             TextFormatFlags flags = TextFormatFlags.SingleLine | TextFormatFlags.NoPadding;
+            // OnPaint draws with the default padding, which puts the text in by a third of what it
+            // adds to a measured width (3 of 9 px under Mono).
+            left += (TextRenderer.MeasureText(mText, font, new Size(int.MaxValue, int.MaxValue), TextFormatFlags.SingleLine).Width - TextRenderer.MeasureText(mText, font, new Size(int.MaxValue, int.MaxValue), flags).Width) / 3;
             foreach (skItemInfo special in mDictSpecial.Values)
             {
                 special.Region = Rectangle.Empty;
@@ -88,10 +91,11 @@ namespace quameVik.CoreModule
                 {
                     continue;
                 }
-                Size before = TextRenderer.MeasureText(mText.Substring(0, index), font, new Size(int.MaxValue, int.MaxValue), flags);
+                // Measured through the special, as a measure leaves out the spaces that end a text.
+                Size before = TextRenderer.MeasureText(mText.Substring(0, index + found[index].Length), font, new Size(int.MaxValue, int.MaxValue), flags);
                 Size size = TextRenderer.MeasureText(found[index], item.DrawFont ?? font, new Size(int.MaxValue, int.MaxValue), flags);
                 item.IndexText = index;
-                item.Region = new Rectangle(left + (index == 0 ? 0 : before.Width), top, size.Width, size.Height);
+                item.Region = new Rectangle(left + before.Width - size.Width, top, size.Width, size.Height);
             }
         }
     }
