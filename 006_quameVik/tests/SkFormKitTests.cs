@@ -107,14 +107,29 @@ namespace BTPhone.Tests
                 host.Show();
                 label.Text = "Read the help page";
                 label.AddSpecial("help", label.Font, Color.Blue);
+                label.AddSpecial("Read", label.Font, Color.Blue);
                 skItemInfo clicked = null;
                 label.ItemClick += (s, e) => clicked = e;
 
                 label.Click(new Point(2, 2));
                 Assert.Null(clicked);
-                Rectangle region = label.GetItemFirst("help").Region;
-                label.Click(new Point(region.X + region.Width / 2, region.Y + region.Height / 2));
-                Assert.Equal("help", clicked.Key);
+                // The words as drawn: inked columns, parted where more than 4 columns lie between.
+                Bitmap bmp = new Bitmap(label.Width, label.Height);
+                label.DrawToBitmap(bmp, new Rectangle(Point.Empty, label.Size));
+                int[] ink = Enumerable.Range(0, bmp.Width).Where(x => Enumerable.Range(0, bmp.Height).Any(y => bmp.GetPixel(x, y).R < 128)).ToArray();
+                int[] starts = ink.Where((x, i) => i == 0 || x - ink[i - 1] > 4).ToArray();
+                int[] ends = ink.Where((x, i) => i == ink.Length - 1 || ink[i + 1] - x > 4).ToArray();
+                // A click on the first or last inked column of a special raises it; one midway to
+                // the next word does not.
+                foreach (int word in new[] { 0, 2 })
+                {
+                    foreach (int x in new[] { starts[word], ends[word], (ends[word] + starts[word + 1] + 1) / 2 })
+                    {
+                        clicked = null;
+                        label.Click(new Point(x, 7));
+                        Assert.Equal(x > ends[word] ? null : word == 0 ? "Read" : "help", clicked?.Key);
+                    }
+                }
             }
         }
 
@@ -184,6 +199,18 @@ namespace BTPhone.Tests
                 Bitmap bmp = new Bitmap(panel.Width, panel.Height);
                 panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
                 Assert.True(HasColor(bmp, new Rectangle(0, 50, 100, 50), c => c.R > 180 && c.G < 100 && c.B < 100));
+
+                // The separator after the first item sits in the gap before the second, across and down.
+                Bitmap split = new Bitmap(5, 5);
+                using (Graphics g = Graphics.FromImage(split)) g.Clear(Color.Blue);
+                panel.skSplitImage = split;
+                panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(62, 2).ToArgb());
+                panel.skFlowDirection = FlowDirection.TopDown;
+                panel.AutoLayout();
+                Assert.Equal(new Point(0, 40 + panel.skMarginItem), second.Location);
+                panel.DrawToBitmap(bmp, new Rectangle(Point.Empty, panel.Size));
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(2, 52).ToArgb());
 
                 Bitmap icon = new Bitmap(20, 20);
                 using (Graphics g = Graphics.FromImage(icon)) g.Clear(Color.Blue);
