@@ -136,21 +136,35 @@ namespace BTPhone.Tests
         [Fact]
         public void MessageBoxButtonsGiveTheirDialogResult()
         {
-            WhenShown<skMessageBox>(box => box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.No).PerformClick());
+            Size shown = Size.Empty, needed = Size.Empty;
+            WhenShown<skMessageBox>(box =>
+            {
+                skButton no = box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.No);
+                shown = no.Size;
+                needed = TextRenderer.MeasureText(no.Text, no.Font);
+                no.PerformClick();
+            });
             Assert.Equal(DialogResult.No, skMessageBox.Show("Delete the file?", "Files", MessageBoxButtons.YesNo));
+            Assert.True(shown.Width >= needed.Width && shown.Height >= needed.Height, shown + " does not hold " + needed);
         }
 
         [Fact]
         public void InputBoxReturnsTheTypedText()
         {
             skMsgInfo info = new skMsgInfo { SourceText = "old name" };
+            bool fieldOnTop = false;
             WhenShown<skMessageBox>(box =>
             {
-                box.Controls.OfType<skTextBox>().Single().InnerTextBox.Text = "new name";
+                skTextBox field = box.Controls.OfType<skTextBox>().Single();
+                // Inside the box, and the control that a click at its middle reaches.
+                fieldOnTop = box.ClientRectangle.Contains(field.Bounds)
+                    && box.GetChildAtPoint(new Point(field.Left + field.Width / 2, field.Top + field.Height / 2)) == field;
+                field.InnerTextBox.Text = "new name";
                 box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.OK).PerformClick();
             });
             Assert.Equal(DialogResult.OK, skInputBox.Show("Rename", "Files", info));
             Assert.Equal("new name", info.SourceText);
+            Assert.True(fieldOnTop);
         }
 
         [Fact]

@@ -16,9 +16,17 @@ namespace quameVik.CoreModule
         public static readonly skMainWindowInfo AppMainWindow = new skMainWindowInfo();
 
         public const int TportflionWidth = 360;
-        public const int TportflionHeight = 100;
+        /// <summary>
+        /// The message area of a message box is 77% of this high: it ends above the input box's
+        /// text field, which skMessageBox puts 61 px down its 140-px box.
+        /// </summary>
+        public const int TportflionHeight = 60;
         public const int TportflionBtnWidth = 80;
-        public const int TportflionMinDiffWidth = 0;
+        /// <summary>
+        /// Taken from the width that a message box's buttons count for: negative, so that a box
+        /// of two buttons (320 px) holds the input box's 298-px text field.
+        /// </summary>
+        public const int TportflionMinDiffWidth = -80;
         public const int TportflionMinPictureboxHeight = 20;
         public const int TportflionMinBottombarHeight = 40;
 

@@ -21,7 +21,7 @@ namespace quameVik.CoreModule
         protected skPanel mTitleLine;
         protected List<skButton> mListBtn;
         protected Size mMinSize;
-        protected Size mSizeBtn;
+        protected Size mSizeBtn = new Size(skGlobal.TportflionBtnWidth, 30);
         protected Point? mPointTxt = null;
 
         protected bool mIsInputMode;
