@@ -234,8 +234,11 @@ namespace BTPhone.Tests
                         }
                     });
                     // Posted and accepted (ErrMsg 0); then refused (ErrMsg 1), and so queued again.
+                    // A queued row is kept once GetOrAddOrDel writes the table (the helper's timer
+                    // reloads it from the file each second), so each post is followed by one at once.
                     Assert.True(helper.PostData(new List<skActionItem> { new skActionItem { ActionKey = "connect" } }));
                     Assert.False(helper.PostData(new List<skActionItem> { new skActionItem { ActionKey = "refused" } }));
+                    helper.GetOrAddOrDel(0, null, null);
                     serving.Wait(5000);
                 }
                 Assert.StartsWith("POST ", received[0]);
