@@ -278,7 +278,7 @@ Public Class LiveUpdateTests
                 Dim form As New LiveUpdateForm(Lang, "2.0", mServer.Root & "full/Upgrade.zip", "", mMainExe, "Client", "", "1.0", False, Md5Hex("another package"), False, True)
                 form.Show()
 
-                Assert.True(WaitFor(Function() File.Exists(Opened)))
+                Assert.True(WaitFor(Function() File.Exists(Opened) AndAlso New FileInfo(Opened).Length > 0))   ' written by the script, not only made
                 Assert.Equal(Browser & "/" & FallbackPage, File.ReadAllText(Opened).Trim())
                 Assert.Equal({"Information"}, mBoxes)
                 Assert.False(File.Exists(Path.Combine(mProgram, "Upgrade.dat")))
