@@ -153,18 +153,29 @@ namespace BTPhone.Tests
         {
             skMsgInfo info = new skMsgInfo { SourceText = "old name" };
             bool fieldOnTop = false;
+            int parentChanges = 0;
             WhenShown<skMessageBox>(box =>
             {
                 skTextBox field = box.Controls.OfType<skTextBox>().Single();
                 // Inside the box, and the control that a click at its middle reaches.
-                fieldOnTop = box.ClientRectangle.Contains(field.Bounds)
-                    && box.GetChildAtPoint(new Point(field.Left + field.Width / 2, field.Top + field.Height / 2)) == field;
-                field.InnerTextBox.Text = "new name";
-                box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.OK).PerformClick();
+                Point middle = new Point(field.Left + field.Width / 2, field.Top + field.Height / 2);
+                fieldOnTop = box.ClientRectangle.Contains(field.Bounds) && box.GetChildAtPoint(middle) == field;
+                // The pointer rests on the field, which has a tooltip: hovering must not detach it.
+                field.ParentChanged += (s, e) => parentChanges++;
+                Cursor.Position = box.PointToScreen(middle);
+                Timer rest = new Timer { Interval = 400 };
+                rest.Tick += (s, e) =>
+                {
+                    rest.Stop();
+                    field.InnerTextBox.Text = "new name";
+                    box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.OK).PerformClick();
+                };
+                rest.Start();
             });
             Assert.Equal(DialogResult.OK, skInputBox.Show("Rename", "Files", info));
             Assert.Equal("new name", info.SourceText);
             Assert.True(fieldOnTop);
+            Assert.Equal(0, parentChanges);
         }
 
         [Fact]

@@ -511,11 +511,6 @@ namespace quameVik.CoreModule
                 this.mToolTip = UtilText.GetString(this.mToolTip);
                 if (!this.mCustomToolTip)
                 {
-                    // Parent is set to null for the comparison and then restored afterwards.
-                    // Detaching from the parent raises the parent-changed handling, so anything
-                    // listening for that event sees two extra changes here.
-                    Control owner = base.Parent;
-                    base.Parent = null;
                     // With skReplaceToolTip set, which is the default, the tooltip always replaces
                     // the text. Otherwise the tooltip is used only when it is no longer than the
                     // text. For example, text "Save" (4 characters) and tooltip "Save file" (9
@@ -524,7 +519,6 @@ namespace quameVik.CoreModule
                     {
                         text = this.mToolTip;
                     }
-                    base.Parent = owner;
                 }
             }
             return text;
