@@ -667,7 +667,7 @@ namespace BTPhone
         /// <summary>
         /// The attribute sets the apartment state of the thread that owns every form created below.
         /// </summary>
-        [MTAThread]
+        [STAThread]
         private static void Main()
         {
             // Visual styles and the text-rendering default are set first because
