@@ -395,13 +395,13 @@ namespace BTPhone
         #region 上传脚本
 
         /// <summary>
-        /// Hides all four panels, including pnlUpload itself.
+        /// Shows only the upload panel, hiding the three others.
         /// </summary>
         private void ShowUploadPage()
         {
             this.pnlInstall.Visible = false;
             this.pnlCertificate.Visible = false;
-            this.pnlUpload.Visible = false;
+            this.pnlUpload.Visible = true;
             this.pnlConfusion.Visible = false;
         }
         #endregion
