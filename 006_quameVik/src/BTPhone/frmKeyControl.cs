@@ -198,6 +198,11 @@ namespace BTPhone
 
         protected override void Dispose(bool disposing)
         {
+            if (disposing && (components != null))
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
         }
 
         void InitializeComponent2()

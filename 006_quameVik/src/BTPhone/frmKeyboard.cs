@@ -52,6 +52,11 @@ namespace BTPhone
 
         protected override void Dispose(bool disposing)
         {
+            if (disposing && (components != null))
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
         }
 
         void InitializeComponent2()

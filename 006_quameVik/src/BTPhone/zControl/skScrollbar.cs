@@ -192,12 +192,13 @@ namespace BTPhone.zControl
         {
 			return default(int);
         }
-        /// <summary>
-        /// Overrides disposal without calling base.Dispose, so the base class does none of its own
-        /// cleanup here.
-        /// </summary>
         protected override void Dispose(bool disposing)
         {
+            if (disposing && (components != null))
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
         }
         private void InitializeComponent()
         {

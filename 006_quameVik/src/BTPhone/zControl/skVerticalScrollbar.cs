@@ -166,11 +166,13 @@ namespace BTPhone.zControl
         {
 			return default(int);
         }
-        /// <summary>
-        /// base.Dispose is never called from this override.
-        /// </summary>
         protected override void Dispose(bool disposing)
         {
+            if (disposing && (components != null))
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
         }
         private void InitializeComponent()
         {

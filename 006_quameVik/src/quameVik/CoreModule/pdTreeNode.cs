@@ -2146,6 +2146,7 @@ namespace quameVik.CoreModule
         /// <param name="disposing"></param>
         protected override void Dispose(bool disposing)
         {
+            base.Dispose(disposing);
         }
 
 
