@@ -182,6 +182,7 @@ namespace quameVik.Android
     public LivingClient(string livingID)
       : base()
     {
+      LivingID = livingID;
       _timerCheckWebScoketState.Elapsed += _timerCheckWebScoketState_Elapsed;
       _timerCheckWebScoketState.Start();
     }
