@@ -162,7 +162,10 @@ namespace quameVik.Android
                         return true;
                     }
                     else
+                    {
                         StartWatchDog(false);
+                        return true;
+                    }
                 }
             }
             catch (TaskCanceledException tcex)
@@ -489,7 +492,7 @@ namespace quameVik.Android
         {
             ElemTryCount[MethodType.MT_RESET_MQTT] = 0;
             HasICEConnected = false;
-            _ = OpenMqttAsync(RegistUrl);
+            _ = OpenMqttAsync(RegistUrl, true);
         }
 
         public void SetFrame(int fps, RTCQuality quality)
