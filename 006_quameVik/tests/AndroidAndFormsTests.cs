@@ -78,6 +78,8 @@ namespace BTPhone.Tests
             new Thread(() => { Thread.Sleep(100); MyReset.Set("job", "a"); }).Start();
             Assert.True(MyReset.WaitOne("job", "a", 5));
             Assert.False(MyReset.WaitOne("job", "b", 0.2));
+            // One Set releases one wait: the next wait on that name waits again.
+            Assert.False(MyReset.WaitOne("job", "a", 0.2));
         }
 
         static void Raise(Control control, string method, EventArgs e)

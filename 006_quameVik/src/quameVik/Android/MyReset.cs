@@ -10,26 +10,26 @@ public class MyReset
     /// <summary>
     /// Events live for the whole process; entries are created on demand and never removed.
     /// </summary>
-    protected static Dictionary<string, ManualResetEvent> mDictReset = new Dictionary<string, ManualResetEvent>();
+    protected static Dictionary<string, EventWaitHandle> mDictReset = new Dictionary<string, EventWaitHandle>();
 
-    public static ManualResetEvent GetOrSet(ResetType type, string groupKey, string itemKey = "", double timeoutAsSecond = 0d)
+    public static EventWaitHandle GetOrSet(ResetType type, string groupKey, string itemKey = "", double timeoutAsSecond = 0d)
     {
         // The key joins group and item with an underscore, so "A" with "" becomes "A_", distinct
         // from "A" with "x".
         string key = $"{groupKey}_{itemKey}";
         lock (mLockerReset)
         {
-            ManualResetEvent item;
+            EventWaitHandle item;
             if (mDictReset.TryGetValue(key, out item) == false)
             {
-                item = new ManualResetEvent(false);
+                item = new EventWaitHandle(false, type == ResetType.AutoResetEvent ? EventResetMode.AutoReset : EventResetMode.ManualReset);
                 mDictReset[key] = item;
             }
             return item;
         }
     }
 
-    protected static void Dispose(ManualResetEvent item)
+    protected static void Dispose(EventWaitHandle item)
     {
         if (item == null)
             return;
