@@ -393,6 +393,7 @@ namespace quameVik.Android
             // Any earlier timer is disposed first so that only one timer raises OnTimedEvent for
             // this object.
             StopTimer();
+            IsStoped = false;
             // With RTC off, the method returns before Timestamps.Start is set, so Start keeps its
             // default value.
             if (ExtConfig.RTC == false) return;
