@@ -2000,6 +2000,7 @@ namespace quameVik.CoreModule
         /// <param name="text">string</param>
         public pdTreeNode(string key, string text)
         {
+            this.mText = text;
         }
 
         /// <summary>
@@ -2012,6 +2013,7 @@ namespace quameVik.CoreModule
         {
             // ForeColor belongs to the base row type. The key argument is not stored by this
             // constructor.
+            this.mText = text;
             this.ForeColor = foreColor;
         }
 
@@ -2024,9 +2026,10 @@ namespace quameVik.CoreModule
         /// <param name="isLabel">IsLabel</param>
         public pdTreeNode(string key, string text, Color foreColor, bool isLabel)
         {
-            // The isLabel argument is stored as the read-only flag. The node's text is not
-            // assigned here.
+            // The isLabel argument is stored as the read-only flag. The node's text is written
+            // to the field directly.
             this.mReadOnly = isLabel;
+            this.mText = text;
             this.ForeColor = foreColor;
         }
 
