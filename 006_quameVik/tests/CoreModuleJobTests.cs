@@ -196,10 +196,15 @@ namespace BTPhone.Tests
             // taken out of it.
             skActionHelper helper = skActionHelper.Instance(RunType.Dev2);
             KeyValuePair<string, string> added = helper.AddItem(new skActionItem { ActionKey = "open" });
+            // A second item in the same second, through Add, and a tick of the helper's timer
+            // before the table is written: both stay queued.
+            helper.Add(skActionGroup.action_main, skActionKey.None, "close");
+            System.Threading.Thread.Sleep(1500);
             helper.GetOrAddOrDel(0, null, null);
             skActionHelper reader = skActionHelper.Instance(RunType.Test3);
             Dictionary<string, string> queued = reader.GetOrAddOrDel(0, null, null);
             Assert.Contains("<ActionKey>open</ActionKey>", queued[added.Key]);
+            Assert.Contains("<ActionValue>close</ActionValue>", queued.Values.Last());
             reader.GetOrAddOrDel(0, null, queued);
             Assert.Empty(skActionHelper.Instance(RunType.Formal).GetOrAddOrDel(0, null, null));
 
@@ -234,11 +239,8 @@ namespace BTPhone.Tests
                         }
                     });
                     // Posted and accepted (ErrMsg 0); then refused (ErrMsg 1), and so queued again.
-                    // A queued row is kept once GetOrAddOrDel writes the table (the helper's timer
-                    // reloads it from the file each second), so each post is followed by one at once.
                     Assert.True(helper.PostData(new List<skActionItem> { new skActionItem { ActionKey = "connect" } }));
                     Assert.False(helper.PostData(new List<skActionItem> { new skActionItem { ActionKey = "refused" } }));
-                    helper.GetOrAddOrDel(0, null, null);
                     serving.Wait(5000);
                 }
                 Assert.StartsWith("POST ", received[0]);

@@ -84,8 +84,8 @@ namespace quameVik.CoreModule
 
         #region 与计数配置有关的函数
         /// <summary>
-        /// Each tick posts a page-count item, re-arms the timer, and replaces the in-memory table
-        /// with the file contents. If an exception is thrown before the timer is re-enabled, it is
+        /// Each tick posts a page-count item, re-arms the timer, and loads the table from the file
+        /// only when none is held. If an exception is thrown before the timer is re-enabled, it is
         /// swallowed and the timer stays stopped.
         /// </summary>
         void DatabaseTimerFinished(object sender, ElapsedEventArgs e)
@@ -94,7 +94,10 @@ namespace quameVik.CoreModule
             {
                 StartPostData(skActionCallBack.ActionPostCount);
                 mTimer.Enabled = true;
-                this.mActionTable = this.LoadActionTable();
+                if (this.mActionTable == null)
+                {
+                    this.mActionTable = this.LoadActionTable();
+                }
             }
             catch (Exception)
             {
@@ -102,16 +105,15 @@ namespace quameVik.CoreModule
         }
 
         /// <summary>
-        /// Returns null if the file cannot be read; GetOrAddOrDel treats a null table as having
-        /// nothing to return.
+        /// Returns an empty table if the file cannot be read.
         /// </summary>
         DataTable LoadActionTable()
         {
+            DataTable dataTable = new DataTable("ActionTable");
+            dataTable.Columns.Add(AType.Key.ToString());
+            dataTable.Columns.Add(AType.Value.ToString());
             try
             {
-                DataTable dataTable = new DataTable("ActionTable");
-                dataTable.Columns.Add(AType.Key.ToString());
-                dataTable.Columns.Add(AType.Value.ToString());
                 if (File.Exists(skPathHelper.ActionPath))
                 {
                     dataTable.ReadXml(skPathHelper.ActionPath);
@@ -120,9 +122,9 @@ namespace quameVik.CoreModule
             }
             catch
             {
-
+                dataTable.Clear();
             }
-            return null;
+            return dataTable;
         }
 
         private void DeleteActionData()
@@ -159,9 +161,9 @@ namespace quameVik.CoreModule
                 new XmlSerializer(typeof(skActionItem)).Serialize(writer, item);
                 value = writer.ToString();
             }
-            // The key is the current time as text at second resolution and in culture format, so
-            // two items added within the same second get the same key.
-            KeyValuePair<string, string> dictAdd = new KeyValuePair<string, string>(DateTime.Now.ToString(), value);
+            // The key is the current time as text at second resolution and in culture format, with
+            // a unique suffix, so two items added within the same second get distinct keys.
+            KeyValuePair<string, string> dictAdd = new KeyValuePair<string, string>(DateTime.Now.ToString() + "_" + Guid.NewGuid().ToString("N"), value);
             DataRow drNew = this.mActionTable.NewRow();
             drNew[AType.Key.ToString()] = dictAdd.Key;
             drNew[AType.Value.ToString()] = dictAdd.Value;
@@ -324,11 +326,13 @@ namespace quameVik.CoreModule
                 item.ActionGroup = skActionGroup.action_main.ToString();
                 item.ActionType = skActionType.count.ToString();
                 item.ActionKey = "Action_main_" + CurrentPage;
-                // Only one post thread is tracked. Any earlier thread is aborted before a new one
-                // starts, so an in-progress post can be cut off.
+                // Only one post thread is tracked. While it is still posting, no new one starts.
                 if (mtaThread != null)
                 {
-                    mtaThread.Abort();
+                    if (mtaThread.IsAlive)
+                    {
+                        return;
+                    }
                     mtaThread = null;
                 }
                 mtaThread = new Thread(new ParameterizedThreadStart(PostDataThread));
@@ -355,7 +359,10 @@ namespace quameVik.CoreModule
 
                 if (mtaThread != null)
                 {
-                    mtaThread.Abort();
+                    if (mtaThread.IsAlive)
+                    {
+                        return;
+                    }
                     mtaThread = null;
                 }
                 mtaThread = new Thread(new ParameterizedThreadStart(PostDataThread));
@@ -589,10 +596,11 @@ namespace quameVik.CoreModule
             // path.
             if (sendImmediately)
             {
-                StartPostData();
+                StartPostData(item, callback);
             }
             else
             {
+                AddItem(item);
                 if (callback != null)
                 {
                     callback(this, null);
