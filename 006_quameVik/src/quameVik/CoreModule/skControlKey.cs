@@ -598,7 +598,7 @@ namespace quameVik.CoreModule
                             if(CheckRectContains(item,e.Location,ref blnRefresh))
                             {
 
-                                return;
+                                break;
                             }
                         }
                         if (blnRefresh == true)
@@ -1252,7 +1252,7 @@ namespace quameVik.CoreModule
 
                 if ((this.mFocused && !skIsUseAssembly) || skIsUseAssembly == true)
                 {
-                    this.DrawCloseButton(graphics, null);
+                    this.DrawCloseButton(graphics, this.GetCurrentItem(mskOpenMapping ? "X" : "+"));
                 }
             }
         }
