@@ -245,6 +245,15 @@ namespace BTPhone.Tests
                 empty.DrawToBitmap(hint, new Rectangle(Point.Empty, empty.Size));
                 Assert.Equal(Color.Blue.ToArgb(), hint.GetPixel(empty.Width - 10, empty.Height / 2).ToArgb());
                 Assert.True(HasColor(hint, new Rectangle(100, 0, 200, 100), c => c.R > 180 && c.G < 100 && c.B < 100));
+
+                // With no items, sized by its items and showing its group name and separators, it
+                // takes the least extent and paints the hint without an icon.
+                skFlowLayoutPanel bare = new skFlowLayoutPanel { Size = new Size(300, 100), BackColor = Color.White, skSplitImage = split, skAutoSizeSubview = true, skShowGroup = true, skGroupName = "Games", skShowNoData = true, skNoDataText = "Nothing here", skNoDataTextColor = Color.Red };
+                bare.IsSuspendLayout = false;
+                Assert.Equal(new Size(1, 0), bare.AutoScrollMinSize);
+                Bitmap bareHint = new Bitmap(bare.Width, bare.Height);
+                bare.DrawToBitmap(bareHint, new Rectangle(Point.Empty, bare.Size));
+                Assert.True(HasColor(bareHint, new Rectangle(100, 0, 200, 100), c => c.R > 180 && c.G < 100 && c.B < 100));
             }
         }
     }

@@ -533,12 +533,11 @@ namespace quameVik.CoreModule
 
         /// <summary>
         /// Returns the larger of the margin-inclusive bottom and the plain bottom over all items,
-        /// or 1 when there is no info list. An empty list throws, because Max has no value to
-        /// return.
+        /// or 1 when there is no info list or it is empty.
         /// </summary>
         public int GetActualHeight()
         {
-            if (skControlsInfoList != null)
+            if (skControlsInfoList != null && skControlsInfoList.Count > 0)
             {
                 int a = skControlsInfoList.Max(x => { return x.Point_bottom_right_mMarginItem.Y; });
                 int b = skControlsInfoList.Max(x => { return x.Bottom; });
@@ -552,7 +551,7 @@ namespace quameVik.CoreModule
 
         public int GetActualWidth()
         {
-            if (skControlsInfoList != null)
+            if (skControlsInfoList != null && skControlsInfoList.Count > 0)
             {
                 int a = skControlsInfoList.Max(x => { return x.Point_bottom_right_mMarginItem.X; });
                 int b = skControlsInfoList.Max(x => { return x.Right; });
@@ -573,8 +572,8 @@ namespace quameVik.CoreModule
             // The label is anchored to the first or last item depending on direction and mode.
             // Mode 0 centres it within a 22 px band beside the item. Mode 1 places it in the
             // margin gap, and for horizontal flow at the bottom of the panel. Other mode values
-            // draw no label. An empty info list throws on the index.
-            if (skShowGroup && mGroupName.Length > 0 && skControlsInfoList != null)
+            // draw no label. An empty info list draws no label.
+            if (skShowGroup && mGroupName.Length > 0 && skControlsInfoList != null && skControlsInfoList.Count > 0)
             {
                 switch (mFlowDirection)
                 {
@@ -663,7 +662,7 @@ namespace quameVik.CoreModule
                     }
                 }
 
-                if (mSplitImage != null)
+                if (mSplitImage != null && skControlsInfoList.Count > 0)
                 {
                     switch (mFlowDirection)
                     {
@@ -753,13 +752,13 @@ namespace quameVik.CoreModule
                         Size size = TextRenderer.MeasureText(mNoDataText, mNoDataTextFont);
                         // With an icon, the text goes mNoDataIconPlaceText below centre and the
                         // method returns. Without an icon, the text is raised by the first item's
-                        // height, which needs a non-empty info list.
+                        // height, or centred when the info list is empty.
                         if (mNoDataIcon != null)
                         {
                             e.Graphics.DrawString(mNoDataText, mNoDataTextFont, new SolidBrush(mNoDataTextColor), new Point(Width - 0 - size.Width, Height / 2 - size.Height / 2 + mNoDataIconPlaceText + mSplitImageOffset.Y));
                             return;
                         }
-                        e.Graphics.DrawString(mNoDataText, mNoDataTextFont, new SolidBrush(mNoDataTextColor), new Point(Width - 0 - size.Width, Height / 2 - skControlsInfoList[0].Height + mSplitImageOffset.Y));
+                        e.Graphics.DrawString(mNoDataText, mNoDataTextFont, new SolidBrush(mNoDataTextColor), new Point(Width - 0 - size.Width, Height / 2 - (skControlsInfoList.Count > 0 ? skControlsInfoList[0].Height : size.Height / 2) + mSplitImageOffset.Y));
                     }
                 }
             }
