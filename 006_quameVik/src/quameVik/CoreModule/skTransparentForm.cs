@@ -33,6 +33,7 @@ namespace quameVik.CoreModule
         /// <param name="backImage">用于对窗体进行透明处理的背景图</param>
         public skTransparentForm(Image backImage)
         {
+            InitializeComponent();
             this.BackImage = backImage;
         }
 
