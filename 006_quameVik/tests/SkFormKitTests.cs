@@ -185,13 +185,15 @@ namespace BTPhone.Tests
             {
                 host.Show();
                 Pump(100);
-                skSplashBox.Show("Saved", host, 0.3);
+                skSplashBox.Show("Saved in the album folder", host, 0.3);
                 skSplashBoxNew.Show("Copied", host, 0.3);
                 Form box = Application.OpenForms.OfType<skSplashBox>().Single();
                 Form boxNew = Application.OpenForms.OfType<skSplashBoxNew>().Single();
                 Assert.True(box.Visible && boxNew.Visible);
                 Assert.Equal(host.PointToScreen(Point.Empty), box.Location);
                 Assert.Equal(host.PointToScreen(Point.Empty), boxNew.Location);
+                // A short message stays on one line.
+                Assert.True(box.Height < 2 * SystemFonts.DefaultFont.Height + 86, box.Size.ToString());
 
                 Pump(1000);
                 Assert.True(box.IsDisposed);

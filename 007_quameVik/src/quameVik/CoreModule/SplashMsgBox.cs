@@ -240,14 +240,14 @@ namespace quameVik.CoreModule
 
             // Reading Handle creates the window, so the form exists before it is sized and shown.
             Graphics g = Graphics.FromHwnd(box.Handle);
-            Size size = g.MeasureString(msg, SystemFonts.DefaultFont).ToSize();
+            Size size = Size.Ceiling(g.MeasureString(msg, SystemFonts.DefaultFont));
+            skSplit splitInfo = new skSplit(39, 26, 47, 40);
             int width = maxWidth;
             if (size.Width < maxWidth)
             {
-                width = size.Width;
+                width = Math.Min(maxWidth, size.Width + splitInfo.iLeft + splitInfo.iRight);
             }
 
-            skSplit splitInfo = new skSplit(39, 26, 47, 40);
             // The layout width excludes the side borders. With maxWidth 200 and the default split,
             // text wraps within 200-39-47 = 114.
             SizeF strSize = g.MeasureString(msg, SystemFonts.DefaultFont, width - splitInfo.iLeft - splitInfo.iRight, new StringFormat(StringFormatFlags.NoFontFallback));
