@@ -186,9 +186,9 @@ namespace quameVik.CoreModule
 		{
 			get
 			{
-				// A null engine means no built-in flow layout runs; placement is left to
+				// The base engine handles docking and anchoring; item placement is left to
 				// AutoLayout.
-				return null;
+				return base.LayoutEngine;
 			}
 		}
 
