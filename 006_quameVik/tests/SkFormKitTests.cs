@@ -80,6 +80,13 @@ namespace BTPhone.Tests
                 form.Send(0x0200, 1, 150, 100);
                 form.Send(0x0202, 0, 150, 100);
                 Assert.Equal(new Point(250, 200), form.Location);
+                // With moving turned off, a drag in the body leaves the form where it is.
+                form.skCanbeMove = false;
+                form.Send(0x0201, 1, 150, 100);
+                Cursor.Position = new Point(500, 400);
+                form.Send(0x0200, 1, 150, 100);
+                form.Send(0x0202, 0, 150, 100);
+                Assert.Equal(new Point(250, 200), form.Location);
 
                 // The corner and edge strips answer the hit test with the resize codes.
                 form.Send(WindowMessages.gvWmNcHitTest, 0, form.Right - 2, form.Bottom - 2);

@@ -167,7 +167,7 @@ namespace quameVik.CoreModule
                     WinMsg(this, new WinMsg(WindowMessages.gvSysComand, (IntPtr)WindowMessages.gvScMove));
                 }
             }
-            else
+            else if (mMouseAction != skMouseAction.NotResize)
             {
                 // Capture is released first so the system sizing loop started by the message below
                 // can take over the mouse.
@@ -190,7 +190,7 @@ namespace quameVik.CoreModule
             mDiffW = Math.Max(SystemInformation.SizingBorderWidth, SystemInformation.BorderSize.Width);
             mDiffH = Math.Max(SystemInformation.SizingBorderWidth, SystemInformation.BorderSize.Height);
             //计算当前窗口是否发生移动或改变大小
-            if (skCanResize && mIsMouseDown && mFormRect.X == 0 && mFormRect.Y == 0 && mFormRect.Width >= Width && mFormRect.Height >= Height)
+            if (skCanbeMove && mIsMouseDown && mFormRect.X == 0 && mFormRect.Y == 0 && mFormRect.Width >= Width && mFormRect.Height >= Height)
             {
                 //窗体位置发生移动
                 int differX = Cursor.Position.X - mMousePoint.X;
@@ -445,7 +445,7 @@ namespace quameVik.CoreModule
             //窗体客户端区域
             Rectangle bounds = Bounds;
             //窗体鼠标坐标
-            Point vPoint = new Point((int)m.LParam & 0xFFFF, (int)m.LParam >> 16 & 0xFFFF);
+            Point vPoint = new Point((short)((long)m.LParam & 0xFFFF), (short)(((long)m.LParam >> 16) & 0xFFFF));
             //位置转换
             vPoint.Offset(-bounds.X, -bounds.Y);
 
