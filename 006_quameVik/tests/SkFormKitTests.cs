@@ -137,6 +137,12 @@ namespace BTPhone.Tests
                         Assert.Equal(x > ends[word] ? null : word == 0 ? "Read" : "help", clicked?.Key);
                     }
                 }
+
+                // Of two specials that start at one place, the longer one is raised.
+                label.AddSpecial("help page", label.Font, Color.Blue);
+                clicked = null;
+                label.Click(new Point(starts[3] + 1, 7));
+                Assert.Equal("help page", clicked?.Key);
             }
         }
 

@@ -515,9 +515,12 @@ namespace quameVik.CoreModule
 				// found at 0 and 1.
 				while ((i = strText.IndexOf(item, i + 1)) >= 0)
 				{
-					// Add throws if two keys start at the same index, for example when one key is
-					// a prefix of another.
-					dict.Add(i, item);
+					// When two keys start at the same index, for example when one key is a prefix
+					// of another, the longer key is kept.
+					if (!dict.ContainsKey(i) || dict[i].Length < item.Length)
+					{
+						dict[i] = item;
+					}
 				}
 			}
 			return dict;
