@@ -159,6 +159,12 @@ namespace BTPhone.Tests
             });
             Assert.Equal(DialogResult.No, skMessageBox.Show("Delete the file?", "Files", MessageBoxButtons.YesNo));
             Assert.True(shown.Width >= needed.Width && shown.Height >= needed.Height, shown + " does not hold " + needed);
+
+            // Cancel with the check box left as it was keeps the caller's choice.
+            skMsgInfo info = new skMsgInfo { CheckBoxText = "Do not ask again", Checked = true };
+            WhenShown<skMessageBox>(box => box.Controls.OfType<skButton>().First(b => b.DialogResult == DialogResult.Cancel).PerformClick());
+            Assert.Equal(DialogResult.Cancel, skMessageBox.Show("Delete the file?", "Files", MessageBoxButtons.OKCancel, info));
+            Assert.True(info.Checked);
         }
 
         [Fact]

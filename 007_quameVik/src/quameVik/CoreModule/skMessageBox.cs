@@ -534,7 +534,7 @@ namespace quameVik.CoreModule
             // The checkbox value is copied back only when the dialog ends with Cancel.
             if (DialogResult == DialogResult.Cancel && mCheckBox != null)
             {
-                mInfo.Checked = mCheckBox.Checked;
+                mInfo.Checked = !mCheckBox.Checked;
             }
             mCheckBox = null;
             // An input box closed with OK hands the typed text back through SourceText.
