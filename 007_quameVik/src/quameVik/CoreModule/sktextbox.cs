@@ -322,7 +322,15 @@ namespace quameVik.CoreModule
         /// disposing is true when called from Dispose() and false from a finalizer. Managed members
         /// such as mTimer and mTextBox may only be touched when it is true.
         /// </summary>
-        protected override void Dispose(bool disposing) { }
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+            {
+                if (mTimer != null) mTimer.Dispose();
+                if (mTextBox != null) mTextBox.Dispose();
+            }
+            base.Dispose(disposing);
+        }
         #endregion
 
         /// <summary>
@@ -333,14 +341,14 @@ namespace quameVik.CoreModule
             get { return null; }
             set { }
         }
-        protected override void OnBackColorChanged(EventArgs e) { }
+        protected override void OnBackColorChanged(EventArgs e) { base.OnBackColorChanged(e); }
         public override Color skBackgroundColor
         {
             get { return default(Color); }
             set { }
         }
-        protected override void OnEnabledChanged(EventArgs e) { }
-        protected override void OnForeColorChanged(EventArgs e) { }
+        protected override void OnEnabledChanged(EventArgs e) { base.OnEnabledChanged(e); }
+        protected override void OnForeColorChanged(EventArgs e) { base.OnForeColorChanged(e); }
         public override void AdjustSize() { }
         protected override void CheckMouseLeave() { }
     }
