@@ -22,6 +22,7 @@ namespace iWechatAssistant
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
         public SelfAccreditEventArgs(int code, string msg, string key, string cpath, bool over = false)
         {
+            m_isOver = over;
         }
         public int IntCode {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
@@ -50,10 +51,11 @@ namespace iWechatAssistant
         public bool IsOver {
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
             get {
-                return true;
+                return m_isOver;
             }
             [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
             set {
+                m_isOver = value;
             }
         }
         
