@@ -28,8 +28,8 @@ namespace quameVik.CoreFoundation
 
         #region write to log file
         static bool bIsAdvanceMode = false;
-        static object lockObject1 = new object();
-        static object lockObject2 = new object();
+        static object logLocker = new object();
+        static object exceptionLogLocker = new object();
         /// <summary>
         /// 写日志文件
         /// </summary>
@@ -80,7 +80,7 @@ namespace quameVik.CoreFoundation
             }
             // Serializes writers so two threads targeting the same timestamped file do not
             // interleave; exception logs use a separate lock and directory.
-            lock (lockObject1)
+            lock (logLocker)
             {
                 try
                 {
@@ -167,7 +167,7 @@ namespace quameVik.CoreFoundation
                 logDir = WorkspaceManager.GetUserRootPath();
                 testDir = logDir.TrimEnd(new char[] { '\\' }) + "\\" + subDir;
             }
-            lock (lockObject2)
+            lock (exceptionLogLocker)
             {
                 try
                 {
