@@ -320,7 +320,7 @@ namespace BTPhone
             this.lockScriptList = false;
 
             StringBuilder sb = new StringBuilder(list.Count);
-            byte index = (byte)1;
+            byte index = 1;
             foreach (scActionItem item in list)
             {
                 if (item.savename == "lassist_hotpatch.bundle.zip")
@@ -329,16 +329,15 @@ namespace BTPhone
                     Log.WriteLine(" *****" + item.url + ":" + item.IconUrl + ":" + item.IconUrl2);
                 }
                 sb.Append(item.name + ": download");
-                scActionItem item2 = item;
                 // Indexing by savename throws when a returned dictionary lacks an item's file, so
                 // every item's savename must be a key.
-                HttpFileContext context = (contexts == null) ? null : contexts[item2.savename];
-                DownLoadResourceTask rowData = new DownLoadResourceTask(item2.name, item2.FullPath, item2.url, context, item2);
+                HttpFileContext context = (contexts == null) ? null : contexts[item.savename];
+                DownLoadResourceTask rowData = new DownLoadResourceTask(item.name, item.FullPath, item.url, context, item);
                 Image img = Abc.SetIconScriptItem(rowData);
                 tbDataGridViewRow row = rowData.SetToCell(this.dgvDownload, 21, img);
                 // Toggles between 1 and 0, starting from 1, so the first row gets rowColor1 and
                 // rows alternate after that.
-                index = index = (byte)(index ^ 1);
+                index = (byte)(index ^ 1);
                 row.CellColor = (index == 0) ? this.rowColor1 : this.rowColor2;
                 CellButtonStates states = new CellButtonStates();
                 // Only state 1 marks the button selected; 0 and any other value fall back to the
