@@ -38,7 +38,7 @@ namespace BTPhone.Tests
             string file = Path.Combine(Folder.AppFolder, "Log", MyLog.FileNameAll);
             MyLog.IsTestMode = true;
             MyLog.Log("hidden");
-            Assert.True(!File.Exists(file) || !File.ReadAllText(file).Contains(MyLog.EncryptString("hidden")));
+            Assert.True(!File.Exists(file) || !File.ReadAllText(file).Contains(MyLog.HashString("hidden")));
 
             // Messages of this run: 5 from one caller, one after another, then 25 from each of two
             // threads at once. No call may block, and each caller's lines reach the file in order.
@@ -63,7 +63,7 @@ namespace BTPhone.Tests
             }
             string[] lines = File.ReadAllLines(file);
             foreach (List<string> list in callers)
-                Assert.Equal(list.Select(MyLog.EncryptString), lines.Intersect(list.Select(MyLog.EncryptString)));
+                Assert.Equal(list.Select(MyLog.HashString), lines.Intersect(list.Select(MyLog.HashString)));
         }
 
         [Fact]

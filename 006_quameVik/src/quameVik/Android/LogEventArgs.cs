@@ -307,7 +307,7 @@ public class LogEventArgs : EventArgs
                 return;
             LogEventArgs e = new LogEventArgs()
                 {
-                    Msg = EncryptString(msg),
+                    Msg = HashString(msg),
                     MsgColor = msgColor,
                     Sender = sender,
                     Result = blnResult
@@ -340,7 +340,7 @@ public class LogEventArgs : EventArgs
         /// Returns a Base64 HMAC-SHA256 digest: 32 bytes, always 44 characters whatever the input
         /// length, and not reversible.
         /// </summary>
-        public static string EncryptString(string str)
+        public static string HashString(string str)
         {
             var hmac = new HMACSHA256(Encoding.UTF8.GetBytes("LOG_HMAC_KEY_PLACEHOLDER"));
             byte[] hash = hmac.ComputeHash(Encoding.UTF8.GetBytes(str));
