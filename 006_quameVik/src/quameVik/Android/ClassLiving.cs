@@ -52,8 +52,7 @@ public class MyLiving
 
     public static LivingClient GetLivingClient(string livingID)
     {
-        LivingClient client = null;
-        return client;
+        return null;
     }
 
 

@@ -411,10 +411,8 @@ namespace quameVik.Android
         {
             try
             {
-                string tp = topic;
-
                 var applicationMessage = new MqttApplicationMessageBuilder()
-                    .WithTopic(tp)
+                    .WithTopic(topic)
                     .WithPayload(arrData)
                     .WithQualityOfServiceLevel(QosLevel)
                     .WithRetainFlag(false)
