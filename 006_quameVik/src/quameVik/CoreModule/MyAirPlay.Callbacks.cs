@@ -10,22 +10,22 @@ namespace quameVik.CoreModule
     public partial class MyAirPlay
     {
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void BhCg12xf5No8J0HqIp(string handle, string deviceId, string deviceName);
+        private delegate void DeviceConnectedCallback(string handle, string deviceId, string deviceName);
 
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void fkxqPXIrJurX2HvA9O(string handle, string deviceId);
+        private delegate void DeviceDisconnectedCallback(string handle, string deviceId);
 
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void iBGScmAcvAh03uHxKi(string handle, string deviceId, int value, string info);
+        private delegate void DeviceInfoCallback(string handle, string deviceId, int value, string info);
 
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void eF4yXuwZVPRMt58Gel(string handle, string deviceId, IntPtr data);
+        private delegate void DeviceDataCallback(string handle, string deviceId, IntPtr data);
 
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void ynbaVHkYb6y9WyTLsf(string handle, string deviceId, IntPtr data, int width, int height);
+        private delegate void VideoFrameCallback(string handle, string deviceId, IntPtr data, int width, int height);
 
         [UnmanagedFunctionPointer(CallingConvention.StdCall, CharSet = CharSet.Unicode)]
-        private delegate void zwFqMMdZSe5ovKSZRp(string handle, string deviceId, int status);
+        private delegate void DeviceStatusCallback(string handle, string deviceId, int status);
 
         private enum USBConnectionStatus
         {

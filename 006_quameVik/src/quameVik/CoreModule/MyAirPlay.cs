@@ -23,17 +23,17 @@ namespace quameVik.CoreModule
         [StructLayout(LayoutKind.Sequential, CharSet = CharSet.Unicode)]
         private struct AirPlayCallbacks
         {
-            public BhCg12xf5No8J0HqIp ConnectedCallback;
+            public DeviceConnectedCallback ConnectedCallback;
 
-            public fkxqPXIrJurX2HvA9O DisconnectedCallback;
+            public DeviceDisconnectedCallback DisconnectedCallback;
 
-            public iBGScmAcvAh03uHxKi InfoCallback;
+            public DeviceInfoCallback InfoCallback;
 
-            public eF4yXuwZVPRMt58Gel DataCallback;
+            public DeviceDataCallback DataCallback;
 
-            public ynbaVHkYb6y9WyTLsf FrameCallback;
+            public VideoFrameCallback FrameCallback;
 
-            public zwFqMMdZSe5ovKSZRp StatusCallback;
+            public DeviceStatusCallback StatusCallback;
         }
 
         private static EventHandler<AdbEventArgs> adbErrorHandler;
