@@ -30,7 +30,7 @@ namespace quameVik.CoreModule
         /// <summary>
         /// The channel that posts; null while not connected.
         /// </summary>
-        public DeviceConnectChannel BbyhbQR5yO
+        public DeviceConnectChannel Channel
         {
             get { return IsConnect ? mChannel : null; }
         }

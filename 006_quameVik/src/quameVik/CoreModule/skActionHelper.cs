@@ -489,8 +489,8 @@ namespace quameVik.CoreModule
                             if (item != null)
                             {
                                 MemoryStream ms = null;
-                                ms = DeviceConnect.Instance().BbyhbQR5yO.GetXmlData(item);
-                                int intResult = DeviceConnect.Instance().BbyhbQR5yO.PostActionData(ms);
+                                ms = DeviceConnect.Instance().Channel.GetXmlData(item);
+                                int intResult = DeviceConnect.Instance().Channel.PostActionData(ms);
                                 // A non-zero ErrMsg in the response keeps the item for retry.
                                 int errMsg = Convert.ToInt32(ms.GetXmlTagContent("ErrMsg"));
                                 if (errMsg != 0)
@@ -537,15 +537,15 @@ namespace quameVik.CoreModule
         private string GetStatSource()
         {
             string strResult = string.Empty;
-            if (DeviceConnect.Instance().BbyhbQR5yO != null)
+            if (DeviceConnect.Instance().Channel != null)
             {
                 // Port 1 selects one source value; any other port, or no connection object at all,
                 // selects the other.
-                if (DeviceConnect.Instance().BbyhbQR5yO.Port != 1)
+                if (DeviceConnect.Instance().Channel.Port != 1)
                 {
                     strResult = skUserStatInfo.Instance.SeR4H09IsA;
                 }
-                else if (DeviceConnect.Instance().BbyhbQR5yO.Port == 1)
+                else if (DeviceConnect.Instance().Channel.Port == 1)
                 {
                     strResult = skUserStatInfo.Instance.Bvb4Ustm3w;
                 }
