@@ -1032,17 +1032,13 @@ namespace quameVik.CoreModule
 
         private void DrawKeyRect(Graphics graphics, Rectangle bounds, Color borderColor, Color fillColor, int lineWidth = 1, float[] dashPattern = null, System.Drawing.Drawing2D.DashStyle dashStyle = System.Drawing.Drawing2D.DashStyle.Dash)
         {
-            int width = bounds.Width - lineWidth * 1;
-            int height = bounds.Height - lineWidth * 1;
-
             // The rectangle is inset by half the line width so a wide stroke stays inside bounds.
             // Example: bounds 0,0,60,60 with width 4 gives 2,2,56,56.
             Rectangle rect = new Rectangle(bounds.X + lineWidth / 2, bounds.Y + lineWidth / 2, bounds.Width - lineWidth, bounds.Height - lineWidth);
-            System.Drawing.Drawing2D.GraphicsPath graphicsPath = new System.Drawing.Drawing2D.GraphicsPath();
             Pen pen;
            
             base.DrawRectangle(graphics, rect, borderColor, fillColor);
-            pen = new Pen(borderColor, (float)lineWidth)
+            pen = new Pen(borderColor, lineWidth)
             {
                 DashStyle = dashStyle
             };
@@ -1061,15 +1057,13 @@ namespace quameVik.CoreModule
                 graphics.DrawLine(pen, point.X + rect.Width, rect.Y, rect.X, rect.Y + rect.Height);
             }
 
-            graphicsPath.Dispose();
             pen.Dispose();
-            graphicsPath = null;
             pen = null;
         }
 
         private void DrawPathWithShadow(Graphics graphics, GraphicsPath path, Color color, int lineWidth = 1, float[] dashPattern = null, System.Drawing.Drawing2D.DashStyle dashStyle = System.Drawing.Drawing2D.DashStyle.Dash)
         {
-            Pen pen = new Pen(color, (float)lineWidth);
+            Pen pen = new Pen(color, lineWidth);
             skBasePen.MakeShadowPen(pen, Color.Black, 1);
             pen.DashStyle = dashStyle;
 
@@ -1140,7 +1134,7 @@ namespace quameVik.CoreModule
                 }
                     
             } else {
-                graphics.DrawRectangle(new Pen(resizeColor, (float)num), rectangle);
+                graphics.DrawRectangle(new Pen(resizeColor, num), rectangle);
             }
             if (this.mskResizeKeyItem == item && skIsUseAssembly == false) {
                 Pen pen = new Pen(resizeColor);

@@ -649,7 +649,7 @@ namespace quameVik.CoreModule
             {
                 if (mShowGrid) 
                 {
-                    using (Pen pen = new Pen(mGridColor, (float)mSplitLineThickness)) 
+                    using (Pen pen = new Pen(mGridColor, mSplitLineThickness)) 
                     {
                         pen.DashStyle = skSplitLineDashStyle;
                         if (skSplitLineWeight != null) {
