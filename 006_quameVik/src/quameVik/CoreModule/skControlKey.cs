@@ -619,12 +619,12 @@ namespace quameVik.CoreModule
                         // and Max keep the width and height from going negative when the pointer
                         // crosses that edge. Example: an item at X 100 with width 60 and the
                         // pointer at X 130 gives left 130, right 160, width 30.
-                        int num = Math.Min(e.Location.X, this.mskResizeKeyItem.X + this.mskResizeKeyItem.Width);
-                        int num2 = Math.Max(e.Location.Y, this.mskResizeKeyItem.Y + this.mskResizeKeyItem.Height);
-                        int num3 = Math.Max(e.Location.X, this.mskResizeKeyItem.X + this.mskResizeKeyItem.Width);
-                        int num4 = Math.Min(e.Location.Y, this.mskResizeKeyItem.Y + this.mskResizeKeyItem.Height);
+                        int left = Math.Min(e.Location.X, this.mskResizeKeyItem.X + this.mskResizeKeyItem.Width);
+                        int bottom = Math.Max(e.Location.Y, this.mskResizeKeyItem.Y + this.mskResizeKeyItem.Height);
+                        int right = Math.Max(e.Location.X, this.mskResizeKeyItem.X + this.mskResizeKeyItem.Width);
+                        int top = Math.Min(e.Location.Y, this.mskResizeKeyItem.Y + this.mskResizeKeyItem.Height);
 
-                        Rectangle rect = new Rectangle(num, num4, num3 - num, num2 - num4);
+                        Rectangle rect = new Rectangle(left, top, right - left, bottom - top);
                         // Minimum size includes a margin on both sides, but only when editing.
                         // Example: a minimum width of 28 with mMargin 5 gives a minimum rectangle
                         // width of 38.
@@ -920,16 +920,16 @@ namespace quameVik.CoreModule
             c2.Offset(-1, -1);
             Rectangle rectangle = item.ActualRect;
             rectangle.Offset(0, 0);
-            int num2 = 0;
+            int borderWidth = 0;
             
-            Color colorvalue = GetBorderColor(item, mKeyValue, ref num2);
+            Color colorvalue = GetBorderColor(item, mKeyValue, ref borderWidth);
             
             DrawKeyRect(
                 graphics, 
                 rectangle, 
                 colorvalue, 
                 item.backgroundColor, 
-                num2, 
+                borderWidth, 
                 item.GetSpliterArray(), 
                 item.GetDrawStyle()
                 );
@@ -1189,14 +1189,6 @@ namespace quameVik.CoreModule
             {
                 return;
             }
-            int width = item.ActualRect.Width;
-            int height = item.ActualRect.Height;
-            int num3 = 10;
-            int num4 = 13;
-            Point text_point = new Point(item.ActualRect.X + width, item.ActualRect.Y + height / 2 - 5);
-            bool show_always_btn = item.showAlwaysBtn;
-            Rectangle rect = item.ActualRect;
-            rect.Offset(0, 0);
             
             // The close button fill switches to the focus colour while the cursor is over the
             // close area around moveStartPoint. It is drawn at item.mAuxRect, so item must not be
@@ -1277,8 +1269,7 @@ namespace quameVik.CoreModule
             item.UseMapping = true;
             item.MinWidth = this.mMenuMinWidth;
             item.MinHeight = this.mMenuMinHeight;
-            bool flag = this.mskListKeyItem != null;
-            if (flag)
+            if (this.mskListKeyItem != null)
             {
                 this.mskListKeyItem.Add(item);
             }
