@@ -501,7 +501,7 @@ namespace quameVik.CoreModule
                         }
 
                         //如果传入的item中有网络不通过的（ErrMsg=999 or 1）的数据则添加在dbs中等待下次需要上传时再连带上传
-                        PostFinished(Convert.ToBoolean(0));
+                        PostFinished(false);
                         // Items that failed are appended back to the table, and the method returns
                         // false.
                         if (mylistData.Count > 0)
