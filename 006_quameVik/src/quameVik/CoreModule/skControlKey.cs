@@ -914,10 +914,10 @@ namespace quameVik.CoreModule
                     mShadowValue = Color.FromArgb(mShadowValue.R, mShadowValue.G, mShadowValue.B, ColorAlpha);
                 }
             }
-            Point c2 = new Point();
-            // c2 is (-1,-1) and shifts each side box's frame one pixel up and left of its text
+            Point frameOffset = new Point();
+            // frameOffset is (-1,-1) and shifts each side box's frame one pixel up and left of its text
             // rectangle.
-            c2.Offset(-1, -1);
+            frameOffset.Offset(-1, -1);
             Rectangle rectangle = item.ActualRect;
             rectangle.Offset(0, 0);
             int borderWidth = 0;
@@ -955,14 +955,14 @@ namespace quameVik.CoreModule
                 switch (item.mTopValue)
                 {
                     case 0:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + c2.X, mTopRect.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + frameOffset.X, mTopRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         break;
                     case 1:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + c2.X, mTopRect.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + frameOffset.X, mTopRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Top, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(mTopRect.X, mTopRect.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                     case 2:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + c2.X, mTopRect.Y + c2.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mTopRect.X + frameOffset.X, mTopRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Top, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(mTopRect.X, mTopRect.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                 }
@@ -970,14 +970,14 @@ namespace quameVik.CoreModule
                 switch (item.mBottomValue)
                 {
                     case 0:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + c2.X, mBottomRect.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + frameOffset.X, mBottomRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         break;
                     case 1:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + c2.X, mBottomRect.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + frameOffset.X, mBottomRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Bottom, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(mBottomRect.X, mBottomRect.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                     case 2:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + c2.X, mBottomRect.Y + c2.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(mBottomRect.X + frameOffset.X, mBottomRect.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Bottom, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(mBottomRect.X, mBottomRect.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                 }
@@ -985,14 +985,14 @@ namespace quameVik.CoreModule
                 switch (item.mLeftValue)
                 {
                     case 0:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + c2.X, LR.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + frameOffset.X, LR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         break;
                     case 1:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + c2.X, LR.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + frameOffset.X, LR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Left, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(LR.X, LR.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                     case 2:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + c2.X, LR.Y + c2.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(LR.X + frameOffset.X, LR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Left, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(LR.X, LR.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                 }
@@ -1000,14 +1000,14 @@ namespace quameVik.CoreModule
                 switch (item.mRightValue)
                 {
                     case 0:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + c2.X, RR.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + frameOffset.X, RR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         break;
                     case 1:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + c2.X, RR.Y + c2.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + frameOffset.X, RR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftBorderColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Right, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(RR.X, RR.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                     case 2:
-                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + c2.X, RR.Y + c2.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
+                        base.DrawRectangle(graphics, new Rectangle(new Point(RR.X + frameOffset.X, RR.Y + frameOffset.Y), mRectSize), item.topRightBottomLeftRectColor, item.backgroundColor);
                         DrawKeyText(graphics, item.Right, aFontColor, new Font("微软雅黑", 8f), new Rectangle(new Point(RR.X, RR.Y), mRectSize), ContentAlignment.MiddleCenter, new Padding(0), mControlValue);
                         break;
                 }
