@@ -915,8 +915,8 @@ namespace quameVik.CoreModule
                 }
             }
             Point frameOffset = new Point();
-            // frameOffset is (-1,-1) and shifts each side box's frame one pixel up and left of its text
-            // rectangle.
+            // frameOffset is (-1,-1) and shifts each side box's frame one pixel up and left of its
+            // text rectangle.
             frameOffset.Offset(-1, -1);
             Rectangle rectangle = item.ActualRect;
             rectangle.Offset(0, 0);
