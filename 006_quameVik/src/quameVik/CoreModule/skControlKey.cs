@@ -359,7 +359,7 @@ namespace quameVik.CoreModule
         }
 
         /// <summary>
-        /// A point counts as a resize grab when it lies closer than hs(item) to the arc point of
+        /// A point counts as a resize grab when it lies closer than GetResizeRadius(item) to the arc point of
         /// any corner. Corners are tested in the order top-left, bottom-left, top-right,
         /// bottom-right, and the first hit sets mResizeRect to the 5x5 box just inside that corner.
         /// The right and bottom edges use Width - 1 and Height - 1 because X + Width is already
@@ -369,25 +369,25 @@ namespace quameVik.CoreModule
         {
             bool bl = false;
 
-            int in_radius = hs(item);
+            int in_radius = GetResizeRadius(item);
 
             // top left arc
-            if (skGetDistance(this.GetArcTopLeftPoint(item.X, item.Y, hs(item)), pos) < in_radius)
+            if (skGetDistance(this.GetArcTopLeftPoint(item.X, item.Y, GetResizeRadius(item)), pos) < in_radius)
             {
                 mResizeRect = new Rectangle(item.X - N, item.Y - N, 5, 5);
                 bl = true;
             }
-            else if (skGetDistance(this.GetArcBottomLeftPoint(item.X, (item.Y + item.Height) - 1, hs(item)), pos) < in_radius)
+            else if (skGetDistance(this.GetArcBottomLeftPoint(item.X, (item.Y + item.Height) - 1, GetResizeRadius(item)), pos) < in_radius)
             {
                 mResizeRect = new Rectangle(item.X - N, (item.Y + item.Height) - N - 1, 5, 5);
                 bl = true;
             }
-            else if (skGetDistance(this.GetArcTopRightPoint((item.X + item.Width) - 1, item.Y, hs(item)), pos) < in_radius)
+            else if (skGetDistance(this.GetArcTopRightPoint((item.X + item.Width) - 1, item.Y, GetResizeRadius(item)), pos) < in_radius)
             {
                 mResizeRect = new Rectangle(((item.X + item.Width) - N) - 1, item.Y - N, 5, 5);
                 bl = true;
             }
-            else if (skGetDistance(this.GetArcBottomRightPoint((item.X + item.Width) - 1, (item.Y + item.Height) - 1, hs(item)), pos) < in_radius)
+            else if (skGetDistance(this.GetArcBottomRightPoint((item.X + item.Width) - 1, (item.Y + item.Height) - 1, GetResizeRadius(item)), pos) < in_radius)
             {
                 mResizeRect = new Rectangle(((item.X + item.Width) - N) - 1, ((item.Y + item.Height) - N) - 1, 5, 5);
                 bl = true;
@@ -894,11 +894,11 @@ namespace quameVik.CoreModule
             // With skIsUseAssembly, the control mode chooses the fill, and the fill and shadow
             // turn translucent when skIsOpen is false. Otherwise they turn translucent only when
             // the control is disabled.
-            Color mShadowValue = b8w(item.shadowMode, mControlValue);
+            Color mShadowValue = GetShadowColor(item.shadowMode, mControlValue);
 
             if (skIsUseAssembly == true)
             {
-                mControlValue = c4y(item.controlMode);
+                mControlValue = GetControlModeColor(item.controlMode);
 
                 if (skIsOpen == false)
                 {
@@ -1018,7 +1018,7 @@ namespace quameVik.CoreModule
         {
             SolidBrush solidBrush = new SolidBrush(foreColor);
             RectangleF layoutRectangle = new RectangleF(rect.X + padding.Left, rect.Y + padding.Top, rect.Width - padding.Left - padding.Right, rect.Height - padding.Top - padding.Bottom);
-            StringFormat stringFormat = this.dKe55u2nRx(alignment);
+            StringFormat stringFormat = this.GetStringFormat(alignment);
             // Mouse-key labels are pinned to the top of their rectangle instead of the vertical
             // alignment passed in.
             if (this.mskControlType == skKeyType.GameMouseKey)

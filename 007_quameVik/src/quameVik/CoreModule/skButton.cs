@@ -218,7 +218,7 @@ namespace quameVik.CoreModule
         /// <summary>
         /// The radius within which a press grabs a key's corner to resize it.
         /// </summary>
-        protected int hs(skKeyItem item)
+        protected int GetResizeRadius(skKeyItem item)
         {
             return item.ResizeSize;
         }
@@ -278,7 +278,7 @@ namespace quameVik.CoreModule
         /// <summary>
         /// The string format that places text as the alignment says.
         /// </summary>
-        protected StringFormat dKe55u2nRx(ContentAlignment alignment)
+        protected StringFormat GetStringFormat(ContentAlignment alignment)
         {
             StringFormat format = new StringFormat();
             int value = (int)alignment;
@@ -290,7 +290,7 @@ namespace quameVik.CoreModule
         /// <summary>
         /// The shadow colour of a key: its colour darkened, more for a higher shadow mode.
         /// </summary>
-        protected Color b8w(int shadowMode, Color color)
+        protected Color GetShadowColor(int shadowMode, Color color)
         {
             int shade = Math.Max(0, 255 - 64 * (shadowMode + 1));
             return Color.FromArgb(color.A, color.R * shade / 255, color.G * shade / 255, color.B * shade / 255);
@@ -299,7 +299,7 @@ namespace quameVik.CoreModule
         /// <summary>
         /// The key colour of a control mode: the button's fore colour.
         /// </summary>
-        protected Color c4y(int controlMode)
+        protected Color GetControlModeColor(int controlMode)
         {
             return mForeColor;
         }
