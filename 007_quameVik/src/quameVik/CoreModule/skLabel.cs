@@ -801,14 +801,13 @@ namespace quameVik.CoreModule
 		protected override void OnPaint(PaintEventArgs e)
 		{
 			base.OnPaint(e);
-			Graphics graphics2 = e.Graphics;
 			// Auto-sized dimensions use the measured size, not the control's current bounds.
-			float num = mAutoWidth ? mWidth : (float)base.Width;
-			float num2 = mAutoHeight ? mHeight : (float)base.Height;
-			SizeF constraintSize = new SizeF(num - (float)mMarginHorizontal, num2 - (float)mMarginVertical);
+			float width = mAutoWidth ? mWidth : base.Width;
+			float height = mAutoHeight ? mHeight : base.Height;
+			SizeF constraintSize = new SizeF(width - mMarginHorizontal, height - mMarginVertical);
 			Color color = GetTextColor();
 			TextFormatFlags flags = mWordWrapping ? TextFormatFlags.WordBreak : TextFormatFlags.SingleLine;
-			TextRenderer.DrawText(graphics2, mText, mTextFont ?? Font, new Rectangle(Point.Empty, Size.Truncate(constraintSize)), color, flags);
+			TextRenderer.DrawText(e.Graphics, mText, mTextFont ?? Font, new Rectangle(Point.Empty, Size.Truncate(constraintSize)), color, flags);
 		}
 		
 		/// <summary>
@@ -837,7 +836,7 @@ namespace quameVik.CoreModule
 				{
 					// The available width is clamped at 0 so margins wider than the label do not
 					// give a negative size.
-					Size textSize = TextRenderer.MeasureText(mText, font, new Size(Math.Max(0, (int)(mWidth - (float)mMarginHorizontal)), int.MaxValue), flags);
+					Size textSize = TextRenderer.MeasureText(mText, font, new Size(Math.Max(0, (int)(mWidth - mMarginHorizontal)), int.MaxValue), flags);
 					mHeight = textSize.Height;
 					if (mHeight <= 0f)
 					{
@@ -864,7 +863,7 @@ namespace quameVik.CoreModule
 		/// </summary>
 		private skItemInfo GetItemInfo(Point mP)
 		{
-			int num = -1;
+			int foundIndex = -1;
 			// Among several matched items, the one whose left edge is nearest the pointer wins,
 			// and it must be closer than 20 pixels unless it is the first match.
 			int offset = 20;
@@ -873,12 +872,12 @@ namespace quameVik.CoreModule
 			{
 				if (item.Value.Region.Contains(mP.X, mP.Y))
 				{
-					int num2 = Math.Abs(mP.X - item.Value.Region.X);
-					if (num < 0 || num2 < offset)
+					int distance = Math.Abs(mP.X - item.Value.Region.X);
+					if (foundIndex < 0 || distance < offset)
 					{
-						num = item.Value.IndexText;
+						foundIndex = item.Value.IndexText;
 						itemInfo = item.Value;
-						offset = num2;
+						offset = distance;
 					}
 				}
 			}
