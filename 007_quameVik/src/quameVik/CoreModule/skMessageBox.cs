@@ -353,9 +353,7 @@ namespace quameVik.CoreModule
                     }
                 }
 
-                int diffWidth = skGlobal.TportflionMinDiffWidth;
-
-                mMinSize = new Size(WidthSum - diffWidth, 140);
+                mMinSize = new Size(WidthSum - skGlobal.TportflionMinDiffWidth, 140);
             }
             Size = mMinSize;
 
@@ -492,7 +490,7 @@ namespace quameVik.CoreModule
                             if (mInfo.PictureSize.Width == 0)
                             {
                                 mPictureBox.Size = skSize.SetSimpleDPISize(new Size(16 * 16, 16 * 16));
-                                mPictureBox.Location = new Point((Width - skSize.SetDPIWidth(mPictureBox.Width)) / 2, (int)(skSize.SetDPIHeight(Height) - skSize.SetDPIHeight(mPictureBox.Height) - skGlobal.TportflionMinPictureboxHeight));
+                                mPictureBox.Location = new Point((Width - skSize.SetDPIWidth(mPictureBox.Width)) / 2, skSize.SetDPIHeight(Height) - skSize.SetDPIHeight(mPictureBox.Height) - skGlobal.TportflionMinPictureboxHeight);
                             }
                             else
                             {
