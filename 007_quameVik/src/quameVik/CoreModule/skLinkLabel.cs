@@ -73,21 +73,21 @@ namespace quameVik.CoreModule
 				Cursor = Cursors.Hand;
 				return;
 			}
-			bool flag1 = false;
+			bool itemHovered = false;
 			foreach (skItemInfo item in mDictSpecial.Values)
 			{
 				if (item.State == 1)
 				{
-					flag1 = true;
+					itemHovered = true;
 				}
 			}
 			// The cursor only changes when it differs, so moving the mouse does not set it again
 			// each time.
-			if (flag1 && Cursor != Cursors.Hand)
+			if (itemHovered && Cursor != Cursors.Hand)
 			{
 				Cursor = Cursors.Hand;
 			}
-			else if (!flag1 && Cursor != mCursor)
+			else if (!itemHovered && Cursor != mCursor)
 			{
 				Cursor = mCursor;
 			}
