@@ -368,9 +368,9 @@ namespace quameVik.CoreModule
 
                 // When this flag is set, one resize is consumed without a layout and without
                 // updating ResizeSize, and the flag is then cleared.
-                if (jJC58YIpHk)
+                if (mSkipNextResizeLayout)
                 {
-                    jJC58YIpHk = false;
+                    mSkipNextResizeLayout = false;
                     skIsResizing = false;
                     return;
                 }

@@ -17,7 +17,7 @@ namespace quameVik.CoreModule
         protected bool mIsSuspendLayout;
         protected Point mSplitImageOffset = Point.Empty;
         protected int mSplitLineThickness = 1;
-        protected bool jJC58YIpHk;
+        protected bool mSkipNextResizeLayout;
 
         public skPanel()
         {
