@@ -495,8 +495,8 @@ namespace quameVik.CoreModule
         }
 
         /// <summary>
-        /// (From 006's copy.) The bitmap is applied once, at the form's current Location. Later
-        /// moves of the main form create a new backdrop instead of redrawing this one.
+        /// The bitmap is applied once, at the form's current Location. Later moves of the main
+        /// form create a new backdrop instead of redrawing this one.
         /// </summary>
         protected override void OnShown(EventArgs e)
         {
