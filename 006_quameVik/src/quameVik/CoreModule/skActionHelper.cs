@@ -84,9 +84,8 @@ namespace quameVik.CoreModule
 
         #region 与计数配置有关的函数
         /// <summary>
-        /// Each tick posts a page-count item, re-arms the timer, and loads the table from the file
-        /// only when none is held. If an exception is thrown before the timer is re-enabled, it is
-        /// swallowed and the timer stays stopped.
+        /// Each tick posts a page-count item and re-arms the timer. If an exception is thrown before
+        /// the timer is re-enabled, it is swallowed and the timer stays stopped.
         /// </summary>
         void DatabaseTimerFinished(object sender, ElapsedEventArgs e)
         {
@@ -94,10 +93,6 @@ namespace quameVik.CoreModule
             {
                 StartPostData(skActionCallBack.ActionPostCount);
                 mTimer.Enabled = true;
-                if (this.mActionTable == null)
-                {
-                    this.mActionTable = this.LoadActionTable();
-                }
             }
             catch (Exception)
             {
