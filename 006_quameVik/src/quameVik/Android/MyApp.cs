@@ -21,9 +21,9 @@ namespace quameVik.Android
 
 		private static skModeType _pcModeType;
 
-		public static skDeviceType PC_DEVICE_TYPE { get; internal set; }
+		public static skDeviceType PC_DEVICE_TYPE { get { return _pcDeviceType; } internal set { _pcDeviceType = value; } }
 
-		public static skModeType PC_MODE_TYPE { get; internal set; }
+		public static skModeType PC_MODE_TYPE { get { return _pcModeType; } internal set { _pcModeType = value; } }
 
 		public static AppUserInfo Current
 		{
