@@ -159,10 +159,11 @@ namespace quameVik.Android
                     _pushSocket.OnPushStateCallback = OnPushCallback;
                     // Fires once, on the first connect timeout; it clears itself, and if the link
                     // is still not Normal the user is logged out.
-                    _pushSocket.OnStartConnectCallBack = () =>
+                    var pushSocket = _pushSocket;
+                    pushSocket.OnStartConnectCallBack = () =>
                     {
-                        _pushSocket.OnStartConnectCallBack = null;
-                        if (_pushSocket != null && _pushSocket.LinkState != LinkState.Normal)
+                        pushSocket.OnStartConnectCallBack = null;
+                        if (_pushSocket == pushSocket && pushSocket.LinkState != LinkState.Normal)
                         {
                             ServerAPI.LogoutCallback?.Invoke(false, EventArgs.Empty);
                             Common.Log("首次连接CenterOSS超时,断开链接");
