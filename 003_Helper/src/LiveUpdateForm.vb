@@ -136,7 +136,7 @@ Public Class LiveUpdateForm
             Application.Exit()
         End If
 
-        If Not _AppExit Then
+        If Not _AppExit AndAlso e.CloseReason <> CloseReason.WindowsShutDown Then
             e.Cancel = True
 
             _blnDownloadSilently = True
@@ -290,14 +290,14 @@ Public Class LiveUpdateForm
         Try
             Folder.CheckFolder(_strUpdateFolder)
 
-            Dim strUpdateZip As String = Path.Combine(_strUpdateFolder, Path.GetFileName(_strUrl))
+            Dim strUpdateZip As String = Path.Combine(_strUpdateFolder, Path.GetFileName(_strUrl.Split("?"c)(0)))
 
             Common.Log("下载liveupdate和hash.ini的压缩包")
             If Utility.DownLoadFile(_strUrl, strUpdateZip, 60) Then
 
                 Common.Log("下载成功,解压")
                 Dim files As Integer = Utility.unzip(strUpdateZip, _strUpdateFolder)
-                If files <= 0 Then Call ShowUpdateFailed() : Exit Sub
+                If files <= 0 Then Common.LogException(String.Format("Update Unzip failure:{0}", strUpdateZip), "DownloadUpgradeNewIncrease") : Exit Sub
 
                 File.Delete(strUpdateZip)
 
@@ -309,7 +309,11 @@ Public Class LiveUpdateForm
 
                 _downloadHead = _strUrl.Replace(Path.GetFileName(_strUrl), "")
                 Common.Log("下载新增列表")
-                DownloadNewList(lstNew)
+                If Not DownloadNewList(lstNew) Then
+                    If File.Exists(_strUpdateFile) Then
+                        File.Delete(_strUpdateFile)
+                    End If
+                End If
             End If
         Catch ex As Exception
             Common.LogException(ex.ToString, "DownloadUpgradeNewIncrease")
@@ -428,6 +432,7 @@ Public Class LiveUpdateForm
             Common.LogException(ex.ToString, "DownloadNewList")
         End Try
 
+        Return blnReturn
     End Function
 
     Private Function IsPathInFolder(ByVal baseFolder As String, ByVal candidatePath As String) As Boolean
@@ -520,6 +525,7 @@ Public Class LiveUpdateForm
         ElseIf RunType.racebowl = Folder.AppType Then
             MessageBox.Show(Me, String.Format(Language.GetString("Update.Message.GoToWebSite")), Language.GetString("Common.Info"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Dim strTmpUrl As String = String.Format("http://zs.syncvendor.example/racebowl")
+            Common.OpenExplorer(strTmpUrl)
         ElseIf RunType.Smart = Folder.AppType Then
             MessageBox.Show(Me, String.Format(Language.GetString("Update.Message.GoToWebSite")), Language.GetString("Common.Info"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Dim strTmpUrl As String = String.Format("http://backup.wxtools.example")

@@ -240,6 +240,7 @@ Public Class LiveUpdateTests
             For Each key As String In {"../outside.txt", "changed.txt"}
                 mServer.Requests.Clear()
                 mServer.Files("/inc/update.zip") = Zip("hash.ini", HashIni("2.0", key, Md5Hex("new")))
+                File.WriteAllText(Path.Combine(mProgram, "Upgrade.dat"), "")   ' left by an earlier update
                 Dim form As New LiveUpdateForm(Lang, "2.0", mServer.Root & "inc/update.zip", "", mMainExe, "Client", "", "1.0", False, "", False, True, False, True)
                 form.Show()
 
@@ -284,6 +285,14 @@ Public Class LiveUpdateTests
                 Assert.False(File.Exists(Path.Combine(mProgram, "Upgrade.dat")))
                 Assert.True(WaitFor(Function() form.IsDisposed))
             Next
+
+            ' An incremental archive that does not unpack: the fallback is shown once.
+            mServer.Files("/inc/update.zip") = Text.Encoding.UTF8.GetBytes("not a zip")
+            mBoxes.Clear()
+            Dim incremental As New LiveUpdateForm(Lang, "2.0", mServer.Root & "inc/update.zip", "", mMainExe, "Client", "", "1.0", False, "", False, True, False, True)
+            incremental.Show()
+            Assert.True(WaitFor(Function() incremental.IsDisposed))
+            Assert.Equal({"Information"}, mBoxes)
         End Sub)
     End Sub
 
