@@ -76,11 +76,13 @@ Public Class LiveUpdateFormNew
     ''' thread. The relative file name resolves against the current directory.
     ''' </summary>
     Private Sub CheckUpdateWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles CheckUpdateWorker.DoWork
+        Dim logText As New System.Text.StringBuilder()
         For Each logLine As String In File.ReadLines("szr.kdt")
             If Not logLine.Contains("Start") Then
-                Me.Invoke(Sub() rtxUpdateLog.Text += logLine)
+                logText.AppendLine(logLine)
             End If
         Next
+        Me.Invoke(Sub() rtxUpdateLog.Text += logText.ToString())
         ' The download button appears only after the whole file has been read.
         Me.Invoke(Sub() btnDownload.Visible = True)
     End Sub
