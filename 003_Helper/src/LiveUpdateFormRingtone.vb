@@ -39,12 +39,12 @@ Public Class LiveUpdateFormRingtone
     End Sub
 
     ''' <summary>
-    ''' Closing never really closes the form unless _AppExit is set: the close is cancelled, the
-    ''' form hides, and the download goes on silently in the background.
+    ''' Closing never really closes the form unless _AppExit is set or Windows is shutting down:
+    ''' the close is cancelled, the form hides, and the download goes on silently in the background.
     ''' </summary>
     Protected Overrides Sub OnFormClosing(e As System.Windows.Forms.FormClosingEventArgs)
         MyBase.OnFormClosing(e)
-        If _AppExit Then Return
+        If _AppExit OrElse e.CloseReason = System.Windows.Forms.CloseReason.WindowsShutDown Then Return
         e.Cancel = True
         _blnDownloadSilently = True
         Hide()
