@@ -57,6 +57,9 @@ Public Class LiveUpdateHelper
         Public Sub New(ByVal iValue As Integer, ByVal status As UpdateStatus, ByVal currentFileName As String, Optional ByVal totalCount As Integer = 0, Optional ByVal currentIndex As Integer = 0)
             mValue = iValue
             mStatus = status
+            mCurrentFileName = currentFileName
+            mTotalFileCounts = totalCount
+            mCurrentIndex = currentIndex
         End Sub
 
         Public Property Value() As Integer
@@ -260,7 +263,11 @@ Public Class LiveUpdateHelper
                 Dim lstNew As List(Of String) = GetNewList(strLocalIniFile, strServerIniFile)
                 _downloadHead = _strUrl.Replace(Path.GetFileName(_strUrl), "")    '文件头
                 Common.Log("下载新增列表")
-                DownloadNewList(lstNew)
+                If Not DownloadNewList(lstNew) Then
+                    If File.Exists(_strUpdateFile) Then
+                        File.Delete(_strUpdateFile)
+                    End If
+                End If
 
             End If
         Catch ex As Exception
@@ -306,10 +313,10 @@ Public Class LiveUpdateHelper
         Dim isSuccess As Boolean = False
         Try
             Dim intCount As Integer = 1  '当前索引
-            Dim iStep As Integer = Math.Floor(100 / lstNew.Count)  '计算每一个文件所占的百分比
+            Dim iStep As Integer = Math.Floor(100 / Math.Max(lstNew.Count, 1))  '计算每一个文件所占的百分比
             For Each newFile In lstNew
                 _CurrentFileName = Path.GetFileName(newFile)   '当前正在下载的文件名称
-                RaiseEvent UpdateNewVersionEvent(Me, New UpdateNewVersionProgress((intCount - 1) * iStep, UpdateNewVersionProgress.UpdateStatus.Downloading, lstNew.Count, intCount))
+                RaiseEvent UpdateNewVersionEvent(Me, New UpdateNewVersionProgress((intCount - 1) * iStep, UpdateNewVersionProgress.UpdateStatus.Downloading, _CurrentFileName, lstNew.Count, intCount))
                 Dim hashIniPath As String = Path.Combine(_strUpdateFolder, "hash.ini") '服务器hash.ini文件地址
                 Dim hashKey As String = IniClass.GetIniSectionKey("Setting", newFile, hashIniPath)  'hash.ini key值用于做文件hash校验
                 Dim currentFileDownloadUrl As String = String.Format("{0}{1}", _downloadHead, newFile)  '当前下载文件url
@@ -352,7 +359,7 @@ Public Class LiveUpdateHelper
                         isSuccess = False
                         Return isSuccess
                     End If
-                    RaiseEvent UpdateNewVersionEvent(Me, New UpdateNewVersionProgress(intCount * iStep, UpdateNewVersionProgress.UpdateStatus.Downloading, lstNew.Count, intCount))
+                    RaiseEvent UpdateNewVersionEvent(Me, New UpdateNewVersionProgress(intCount * iStep, UpdateNewVersionProgress.UpdateStatus.Downloading, _CurrentFileName, lstNew.Count, intCount))
                     intCount += 1
                 End If
             Next
