@@ -183,9 +183,10 @@ namespace AppInfo
                 settings.IgnoreWhitespace = true;
                 settings.ValidationType = ValidationType.None;
                 XmlDocument xmlDoc = new XmlDocument();
-                XmlReader xmlReader = XmlReader.Create(configFile, settings);
-                xmlDoc.Load(xmlReader);
-                xmlReader.Close();
+                using (XmlReader xmlReader = XmlReader.Create(configFile, settings))
+                {
+                    xmlDoc.Load(xmlReader);
+                }
                 if (xmlDoc[StringTable.LN9PKoKDFc(792)] != null
                     && xmlDoc[StringTable.LN9PKoKDFc(792)][StringTable.LN9PKoKDFc(822)] != null
                     && xmlDoc[StringTable.LN9PKoKDFc(792)][StringTable.LN9PKoKDFc(822)][StringTable.LN9PKoKDFc(864)] != null)

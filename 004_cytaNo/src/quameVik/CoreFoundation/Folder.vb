@@ -82,9 +82,10 @@ Partial Public Class Folder
             settings.ValidationType = ValidationType.None
 
             Dim xddoc As New XmlDocument
-            Dim xdReader As XmlReader = XmlReader.Create(strConfigFile, settings)
-            xddoc.Load(xdReader)
-            xdReader.Close()
+            Using xdReader As XmlReader = XmlReader.Create(strConfigFile, settings)
+                xddoc.Load(xdReader)
+                xdReader.Close()
+            End Using
 
             ' Any missing level keeps the zh-CN default.
             If xddoc.Item("configuration") Is Nothing OrElse xddoc.Item("configuration").Item("applicationSettings") Is Nothing OrElse xddoc.Item("configuration").Item("applicationSettings").Item("quameVik.My.MySettings") Is Nothing Then
