@@ -13,14 +13,27 @@ Public Class cytaNoTests
         Return path.Replace("\", "/")
     End Function
 
+    ' What Main prints, the result that the calling program reads.
+    Private Shared Function Run(ParamArray args() As String) As String
+        Dim out As New StringWriter()
+        Dim before As TextWriter = Console.Out
+        Console.SetOut(out)
+        Try
+            Global.cytaNo.cytaNo.Main(args)
+        Finally
+            Console.SetOut(before)
+        End Try
+        Return out.ToString().Trim()
+    End Function
+
     <Fact>
     Public Sub VerbsWriteWavMadeFromTheSource()
         Dim dir As String = NewFolder()
         Dim src As String = Path.Combine(dir, "in.silk")
         File.WriteAllBytes(src, New Byte() {1, 2, 3, 4, 5})
 
-        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", src, Path.Combine(dir, "a.wav")})
-        Global.cytaNo.cytaNo.Main(New String() {"Aud2Wav", src, Path.Combine(dir, "b.wav"), "KEY"})
+        Assert.Equal("True", Run("SilkToWav", src, Path.Combine(dir, "a.wav")))
+        Assert.Equal("True", Run("Aud2Wav", src, Path.Combine(dir, "b.wav"), "KEY"))
 
         For Each name As String In New String() {"a.wav", "b.wav"}
             Dim wav As Byte() = File.ReadAllBytes(Path.Combine(dir, name))
@@ -37,11 +50,11 @@ Public Class cytaNoTests
         Dim dst As String = Path.Combine(dir, "out.wav")
         File.WriteAllBytes(src, New Byte() {9, 9})
 
-        Global.cytaNo.cytaNo.Main(New String() {"ToMp3", src, dst})
-        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", src})
-        Global.cytaNo.cytaNo.Main(New String() {"Aud2Wav", src, dst})
-        Global.cytaNo.cytaNo.Main(New String() {"SilkToWav", Path.Combine(dir, "missing.silk"), dst})
-        Global.cytaNo.cytaNo.Main(New String() {})
+        Assert.Equal("Flase", Run("ToMp3", src, dst))
+        Assert.Equal("Flase", Run("SilkToWav", src))
+        Assert.Equal("Flase", Run("Aud2Wav", src, dst))
+        Assert.Equal("Flase", Run("SilkToWav", Path.Combine(dir, "missing.silk"), dst))
+        Assert.Equal("", Run())
 
         Assert.False(File.Exists(dst))
     End Sub

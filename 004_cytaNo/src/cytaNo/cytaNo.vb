@@ -20,7 +20,7 @@ Module cytaNo
 
     <DllImport("Kernel32.dll", _
                 EntryPoint:="SetDllDirectory", _
-                 CallingConvention:=CallingConvention.Cdecl)>
+                 CallingConvention:=CallingConvention.Winapi)>
     Public Function SetDllDirectory(ByVal lpPathName As String) As Boolean
 
     End Function
@@ -35,7 +35,7 @@ Module cytaNo
         Try
             If arrArgs Is Nothing OrElse arrArgs.Length = 0 Then Return
             Dim strCmd As String
-            Dim returnCode As Integer = 0
+            Dim returnCode As Integer = -1
 
             strCmd = arrArgs(0)
 
@@ -44,7 +44,7 @@ Module cytaNo
                 If arrArgs.Length = 3 Then
                     ' The library is loaded on first call, not at start-up, so the search
                     ' directory must be set before it; otherwise loading fails and the exception
-                    ' is only printed.
+                    ' is caught below.
                     SetDllDirectory(IO.Path.Combine(Folder.CacheFolder, "RubbishClearWebPage"))
                     returnCode = SilkToWav(arrArgs(1), arrArgs(2))
                 End If
@@ -56,15 +56,16 @@ Module cytaNo
                 End If
             End If
 
-            ' An unknown command or wrong argument count leaves returnCode at 0, so True is
-            ' printed then too.
+            ' An unknown command or wrong argument count leaves returnCode at -1, so Flase is
+            ' printed then.
             If returnCode = 0 Then
-                Debug.Print("True")
+                Console.WriteLine("True")
             Else
-                Debug.Print("Flase")
+                Console.WriteLine("Flase")
             End If
         Catch ex As Exception
             Debug.Print(ex.ToString)
+            Environment.ExitCode = 1
         End Try
     End Sub
 
