@@ -118,7 +118,7 @@ Public Class tbBaseForm
     End Sub
     ''' <summary>
     ''' Hook order is buttons, InitControls, SetInterface, BeforeFormShow. Any exception is
-    ''' swallowed, and InitCompleted still becomes True.
+    ''' traced, and InitCompleted then stays False.
     ''' </summary>
     Private Sub tbBaseForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -151,11 +151,10 @@ Public Class tbBaseForm
                 End If
                 Activate()
             End If
-
+            m_InitCompleted = True
         Catch ex As Exception
-
+            System.Diagnostics.Trace.WriteLine(ex.ToString())
         End Try
-        m_InitCompleted = True
     End Sub
     Protected Overrides Sub OnFormClosed(ByVal e As System.Windows.Forms.FormClosedEventArgs)
         MyBase.OnFormClosed(e)
