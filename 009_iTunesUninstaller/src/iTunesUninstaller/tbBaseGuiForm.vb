@@ -382,7 +382,9 @@ Partial Public Class tbBaseGuiForm
             Dim CommandCode As Integer = TrackPopupMenu(SystemMenu, TPM_RETURNCMD, MousePos.X, MousePos.Y, 0, Me.Handle, WindowRect)
             ' The chosen command is sent back as WM_SYSCOMMAND, so the window carries out Move,
             ' Close and the rest as if the standard menu were used.
-            SendMessage(Me.Handle, WM_SYSCOMMAND, CommandCode, 0)
+            If CommandCode <> 0 Then
+                SendMessage(Me.Handle, WM_SYSCOMMAND, CommandCode, 0)
+            End If
         End If
     End Sub
 
@@ -393,9 +395,9 @@ Partial Public Class tbBaseGuiForm
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
         MyBase.OnTextChanged(e)
         If Me.tbShowTitleOnForm Then
-            ' Only the title strip right of the icon slot is invalidated, so a Text change redraws
-            ' the title without repainting the whole skin.
-            Me.Invalidate(New Rectangle(m_TitleLocation.X + 16, m_TitleLocation.Y, Me.m_MostLeftButtonPosX, m_TitleLocation.Y + 25))
+            ' Only the title strip, right of the icon when one is drawn, is invalidated, so a Text
+            ' change redraws the title without repainting the whole skin.
+            Me.Invalidate(New Rectangle(m_TitleLocation.X + If(Me.m_ShowIconOnForm AndAlso Me.Icon IsNot Nothing, 16, 0), m_TitleLocation.Y, Me.m_MostLeftButtonPosX, m_TitleLocation.Y + 25))
         End If
     End Sub
 
@@ -449,7 +451,9 @@ Partial Public Class tbBaseGuiForm
             If Me.m_ShowIconOnForm AndAlso Me.Icon IsNot Nothing Then
                 ' The form icon is scaled into the 16x16 slot, and the title text then starts 16
                 ' pixels further right.
-                g.DrawImage(Me.Icon.ToBitmap, New Rectangle(titleX, m_TitleLocation.Y, 16, 16))
+                Using iconBitmap As Bitmap = Me.Icon.ToBitmap
+                    g.DrawImage(iconBitmap, New Rectangle(titleX, m_TitleLocation.Y, 16, 16))
+                End Using
                 titleX = titleX + 16
             End If
 
@@ -461,8 +465,10 @@ Partial Public Class tbBaseGuiForm
             ' drawn next. (16 - height) / 2 centres the text on the icon row. For example, a
             ' height of 12 gives an offset of 2, and text taller than 16 moves above
             ' tbTitleLocation.Y.
-            g.DrawString(Me.Text, Me.tbTitleFont, New SolidBrush(tbTitleBackColor), titleX + 2, m_TitleLocation.Y + (16 - s.Height) / 2 + 1)
-            g.DrawString(Me.Text, Me.tbTitleFont, New SolidBrush(tbTitleForeColor), titleX + 1, m_TitleLocation.Y + (16 - s.Height) / 2 + 0)
+            Using backBrush As New SolidBrush(tbTitleBackColor), foreBrush As New SolidBrush(tbTitleForeColor)
+                g.DrawString(Me.Text, Me.tbTitleFont, backBrush, titleX + 2, m_TitleLocation.Y + (16 - s.Height) / 2 + 1)
+                g.DrawString(Me.Text, Me.tbTitleFont, foreBrush, titleX + 1, m_TitleLocation.Y + (16 - s.Height) / 2 + 0)
+            End Using
         End If
     End Sub
 
