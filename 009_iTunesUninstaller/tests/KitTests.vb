@@ -108,6 +108,20 @@ Public Class KitTests
             button.tbAutoSizeEx = True
             button.tbText = "Remove all"
             Assert.Equal(8 + TextRenderer.MeasureText("Remove all", button.Font).Width, button.Width)
+            ' A tip drawn on the button stacks under the text once.
+            button.tbTextAlign = ContentAlignment.TopCenter
+            button.tbShowToolTipOnButton = True
+            button.tbToolTip = "2 apps"
+            Assert.Equal(8 + TextRenderer.MeasureText("Remove all", button.Font).Height + TextRenderer.MeasureText("2 apps", button.Font).Height, button.Height)
+            ' Text set through a Control reference is the button's text.
+            CType(button, Control).Text = "Keep data"
+            Assert.Equal("Keep data", button.tbText)
+        End Using
+        ' With no background, the state images give the size.
+        Using button As New tbButton()
+            button.tbImageMouseLeave = New Bitmap(30, 12)
+            button.tbAutoSize = True
+            Assert.Equal(New Size(30, 12), button.Size)
         End Using
     End Sub
 

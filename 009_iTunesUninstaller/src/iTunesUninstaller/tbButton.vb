@@ -738,8 +738,8 @@ Partial Public Class tbButton
                 NewWidth += m_CloseSize.Width + m_CloseHoldPlace
             End If
 
-            ' Adds the tip height and spacing whenever tip text is set.
-            If Me.tbToolTip.Length > 0 Then
+            ' Adds the tip height and spacing when tip text is set and not already stacked with the text.
+            If Me.tbToolTip.Length > 0 AndAlso Not m_ShowToolTipOnButton Then
                 NewHeight += (m_TextSpaceTip + TextRenderer.MeasureText(m_ToolTip, m_ToolTipFont).Height)
             End If
             '要求绘制的空间大小与现有大小不一样，需要重新调整
@@ -782,12 +782,12 @@ Partial Public Class tbButton
                 ' The background width is divided by the numeric value of its state, so the
                 ' control takes the size of one slice.
                 Me.Size = New Size(m_ImageBackground.Width \ CInt(m_ImageBackgroundState), m_ImageBackground.Height)
-            ElseIf Not m_IconMouseLeave Is Nothing Then
-                Me.Size = m_IconMouseLeave.Size
-            ElseIf Not m_IconMouseHover Is Nothing Then
-                Me.Size = m_IconMouseHover.Size
-            ElseIf Not m_IconMouseDown Is Nothing Then
-                Me.Size = m_IconMouseDown.Size
+            ElseIf Not m_imgMouseLeave Is Nothing Then
+                Me.Size = m_imgMouseLeave.Size
+            ElseIf Not m_imgMouseHover Is Nothing Then
+                Me.Size = m_imgMouseHover.Size
+            ElseIf Not m_imgMouseDown Is Nothing Then
+                Me.Size = m_imgMouseDown.Size
             End If
         End If
 
@@ -817,9 +817,9 @@ Partial Public Class tbButton
 
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
         MyBase.OnTextChanged(e)
-        ' Me.Text resolves to the shadowing Text property here, so this reassigns m_Text to
-        ' itself. The effect is the resize and repaint done inside tbText.
-        Me.tbText = Me.Text
+        ' MyBase.Text reads the base control text, which is stored through tbText with the
+        ' resize and repaint done there.
+        Me.tbText = MyBase.Text
     End Sub
 
     Protected Overrides Sub OnFontChanged(ByVal e As System.EventArgs)
