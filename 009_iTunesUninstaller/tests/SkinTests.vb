@@ -57,6 +57,10 @@ Public Class SkinTests
             Resources.btn_close.Dispose()
             SavePng(Path.Combine(folder, "btn_close.png"), 5, 4)
             Assert.Equal(New Size(5, 4), Resources.btn_close.Size)
+            ' A dead image whose file is gone falls back to the embedded art.
+            Resources.btn_close.Dispose()
+            File.Delete(Path.Combine(folder, "btn_close.png"))
+            Assert.Equal(New Size(80, 20), Resources.btn_close.Size)
         Finally
             RemoveSkin()
         End Try

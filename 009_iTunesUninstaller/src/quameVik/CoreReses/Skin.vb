@@ -120,6 +120,7 @@ Namespace quameVik.CoreReses
                 ' that case only {key}.png is reloaded from the current skin folder.
                 Dim w As Integer = CType(objReturn, System.Drawing.Bitmap).Width
             Catch
+                objReturn = Nothing
                 Dim filename As String = System.IO.Path.Combine(GetSkinFilePath(), String.Format("{0}.png", strKey))
                 If System.IO.File.Exists(filename) Then
                     objReturn = GetImageFormFileName(filename)
