@@ -33,18 +33,3 @@ namespace kW3qYnNsGYLQNfRbwIa
         }
     }
 }
-
-namespace quameVik.CoreModule.Interop
-{
-    internal partial class NativeMethods
-    {
-        /// <summary>
-        /// The obfuscated return type of the layered-window calls, from the half of this partial
-        /// class that is not in the repo: a Win32 BOOL.
-        /// </summary>
-        internal struct ugBYmFZnThbKP4vwXl
-        {
-            public int Value;
-        }
-    }
-}

@@ -85,7 +85,7 @@ namespace quameVik.CoreModule.Interop
         /// expects.
         /// </summary>
         [DllImport("user32.dll", EntryPoint = "UpdateLayeredWindow", ExactSpelling = true, SetLastError = true)]
-        public static extern NativeMethods.ugBYmFZnThbKP4vwXl UpdateLayeredWindow(IntPtr hwnd, IntPtr hdcDst, ref NativeMethods.POINT pptDst, ref NativeMethods.SIZE psize, IntPtr hdcSrc, ref NativeMethods.POINT pptSrc, int crKey, ref NativeMethods.BLENDFUNCTION pblend, int dwFlags);
+        public static extern bool UpdateLayeredWindow(IntPtr hwnd, IntPtr hdcDst, ref NativeMethods.POINT pptDst, ref NativeMethods.SIZE psize, IntPtr hdcSrc, ref NativeMethods.POINT pptSrc, int crKey, ref NativeMethods.BLENDFUNCTION pblend, int dwFlags);
 
         [DllImport("user32.dll", EntryPoint = "GetDC", ExactSpelling = true, SetLastError = true)]
         public static extern IntPtr GetDC(IntPtr hWnd);
@@ -97,13 +97,13 @@ namespace quameVik.CoreModule.Interop
         public static extern IntPtr CreateCompatibleDC(IntPtr hDC);
 
         [DllImport("gdi32.dll", EntryPoint = "DeleteDC", ExactSpelling = true, SetLastError = true)]
-        public static extern NativeMethods.ugBYmFZnThbKP4vwXl DeleteDC(IntPtr hdc);
+        public static extern bool DeleteDC(IntPtr hdc);
 
         [DllImport("gdi32.dll", EntryPoint = "SelectObject", ExactSpelling = true)]
         public static extern IntPtr SelectObject(IntPtr hDC, IntPtr hObject);
 
         [DllImport("gdi32.dll", EntryPoint = "DeleteObject", ExactSpelling = true, SetLastError = true)]
-        public static extern NativeMethods.ugBYmFZnThbKP4vwXl DeleteObject(IntPtr hObject);
+        public static extern bool DeleteObject(IntPtr hObject);
     }
     #endregion
 }
