@@ -41,7 +41,7 @@ Public Class LiveUpdateForm
 
         Me.tbGuiBackground = My.Resources.frm_bg_blank
         Me.tbSplit = "10,50,10,33"
-        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(233, Byte), Integer), CType(CType(237, Byte), Integer), CType(CType(243, Byte), Integer))
+        Me.BackColor = System.Drawing.Color.FromArgb(233, 237, 243)
 
         Me.FilletRadius = 5
 
