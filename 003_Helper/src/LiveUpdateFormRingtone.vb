@@ -122,22 +122,20 @@ Public Class LiveUpdateFormRingtone
                 Return
             End If
 
-            ' The status codes are 2 for progress, 1 and 4 for failure, 3 for network
-            ' disconnected, and 0 for a finished download.
-            If e.Status = 2 Then
+            If e.Status = LiveUpdateHelper.UpdateNewVersionProgress.UpdateStatus.Downloading Then
                 prgDownload.tbPlayValue = e.Value
                 lblMessage.Text = Language.GetString("Main.Message.DownloadingNewVersion")
 
-            ElseIf e.Status = 1 Then
+            ElseIf e.Status = LiveUpdateHelper.UpdateNewVersionProgress.UpdateStatus.DownloadFailed Then
                 '下载异常
                 ShowUpdateFailed()
-            ElseIf e.Status = 3 Then
+            ElseIf e.Status = LiveUpdateHelper.UpdateNewVersionProgress.UpdateStatus.NetworkUnAvailable Then
                 ' 网络断开无法升级
                 ShowNetworkDisconnectCanNotUpgrade()
-            ElseIf e.Status = 0 Then
+            ElseIf e.Status = LiveUpdateHelper.UpdateNewVersionProgress.UpdateStatus.DownloadSucceed Then
                 DoWorkOnDownloadSucceed()
                 AppExit()
-            ElseIf e.Status = 4 Then
+            ElseIf e.Status = LiveUpdateHelper.UpdateNewVersionProgress.UpdateStatus.UpdateFailed Then
                 ShowUpdateFailed()
             End If
         Catch ex As System.Exception
