@@ -84,7 +84,6 @@ Partial Public Class Folder
             Dim xddoc As New XmlDocument
             Using xdReader As XmlReader = XmlReader.Create(strConfigFile, settings)
                 xddoc.Load(xdReader)
-                xdReader.Close()
             End Using
 
             ' Any missing level keeps the zh-CN default.
