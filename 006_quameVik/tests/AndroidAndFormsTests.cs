@@ -64,6 +64,41 @@ namespace BTPhone.Tests
             string[] lines = File.ReadAllLines(file);
             foreach (List<string> list in callers)
                 Assert.Equal(list.Select(MyLog.HashString), lines.Intersect(list.Select(MyLog.HashString)));
+
+            // The UI callback gets each entry, an exception is logged with its details (also under
+            // a title), and a file past MaxLine lines rolls over to the next number each time.
+            List<string> seen = new List<string>();
+            FieldInfo callback = typeof(MyLog).GetField("EventLogCallback", BindingFlags.NonPublic | BindingFlags.Static);
+            callback.SetValue(null, new EventHandler<LogEventArgs>((s, e) => { lock (seen) seen.Add(e.Msg); }));
+            int maxLine = MyLog.MaxLine;
+            MyLog.IsTestMode = false;
+            MyLog.MaxLine = 1;
+            try
+            {
+                foreach (Action log in new Action[] { () => MyLog.LogException(new Exception("a" + run)), () => MyLog.LogException(new Exception("b" + run), "Save"),
+                    () => MyLog.LogException(new Exception("c" + run), "Save"), () => MyLog.Log("d" + run), () => MyLog.Log("e" + run), () => MyLog.Log("f" + run) })
+                {
+                    log();
+                    Thread.Sleep(300);
+                }
+                for (int i = 0; i < 50 && seen.Count < 6; i++)
+                    Thread.Sleep(100);
+                Thread.Sleep(500);
+            }
+            finally { MyLog.IsTestMode = true; MyLog.MaxLine = maxLine; callback.SetValue(null, null); }
+            Assert.Contains(MyLog.HashString("出错：" + new Exception("a" + run)), seen);
+            Assert.Equal(6, seen.Distinct().Count());
+            Assert.True(File.ReadAllLines(Path.Combine(Folder.AppFolder, "Log", MyLog.ListFileName.Last())).Length <= 2);
+
+            // Log files older than the days to keep are deleted, with or without a number.
+            string dir = Path.Combine(Path.GetTempPath(), run);
+            string today = "log-all-" + DateTime.Now.ToString("yyyyMMdd") + "_1.txt";
+            Directory.CreateDirectory(dir);
+            foreach (string name in new[] { "log-all-20200101.txt", "log-rtc-20200101_1.txt", today })
+                File.WriteAllText(Path.Combine(dir, name), "");
+            MyLog.ClearOldLog(dir);
+            Assert.Equal(new[] { today }, Directory.GetFiles(dir).Select(Path.GetFileName));
+            Directory.Delete(dir, true);
         }
 
         [Fact]

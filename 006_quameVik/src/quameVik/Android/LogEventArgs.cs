@@ -80,10 +80,11 @@ public class LogEventArgs : EventArgs
                 try
                 {
                     string fileName = item.Name;
-                    string[] dateParts = fileName.Split('_')[0].Split('-');
-                    int year = int.Parse(dateParts[0]);
-                    int month = int.Parse(dateParts[1]);
-                    int day = int.Parse(dateParts[2]);
+                    // "log-all-20240101_1.txt": the date is the third dash-separated part.
+                    string date = fileName.Split('_', '.')[0].Split('-')[2];
+                    int year = int.Parse(date.Substring(0, 4));
+                    int month = int.Parse(date.Substring(4, 2));
+                    int day = int.Parse(date.Substring(6, 2));
 
                     DateTime fileDate = new DateTime(year, month, day);
                     TimeSpan diff = DateTime.Now - fileDate;
@@ -111,7 +112,7 @@ public class LogEventArgs : EventArgs
         private static LogEventArgs AddLogFile(LogEventArgs c, bool e = false)
         {
 
-            LogEventArgs args = null;
+            LogEventArgs args = c;
             try
             {
                 string dirLog = Path.Combine(Folder.AppFolder, "Log");
@@ -157,16 +158,17 @@ public class LogEventArgs : EventArgs
                         ListFileName.Add(FileNameAll);
                 }
                 int count = 0;
-                // Adds a new name while the current file holds more than MaxLine lines, e.g. 1001
-                // lines with MaxLine 1000. The loop is capped at 100 rounds so it cannot spin
-                // without end.
+                // Adds the next numbered name (_1, _2, ...) while the current file holds more than
+                // MaxLine lines, e.g. 1001 lines with MaxLine 1000. The loop is capped at 100
+                // rounds so it cannot spin without end.
                 while (File.Exists(Path.Combine(dirLog, ListFileName.Last())))
                 {
                     var strLines = System.IO.File.ReadAllLines(Path.Combine(dirLog, ListFileName.Last()));
                     if (strLines.Length > MaxLine)
                     {
                         string fname = FileNameAll.Split('.')[0];
-                        ListFileName.Add(fname + "_1.txt");
+                        string[] last = ListFileName.Last().Split('.')[0].Split('_');
+                        ListFileName.Add(fname + "_" + (last.Length == 2 ? int.Parse(last[1]) + 1 : 1) + ".txt");
                     }
                     else
                     {
@@ -314,26 +316,27 @@ public class LogEventArgs : EventArgs
                 };
 
             // The first message is written synchronously so the file-name chain exists before the
-            // writer thread runs.
-            if (ListFileName.Count == 0)
+            // writer thread runs. The lock keeps two first callers from both building the chain
+            // or both starting a writer.
+            lock (lockerFile)
             {
-                AddLogFile(e);
-            }
-            else
-            {
-                lock (lockerFile)
+                if (ListFileName.Count == 0)
+                {
+                    AddLogFile(e);
+                }
+                else
                 {
                     queueFile.Enqueue(e);
                     ResetDataCenter.Set(ResetType.AutoResetEvent, nameof(MyLog));
                 }
-            }
-            // The writer thread is started lazily, on the first message that gets past the
-            // filters.
-            if (threadFile != null)
-                return;
+                // The writer thread is started lazily, on the first message that gets past the
+                // filters.
+                if (threadFile != null)
+                    return;
 
-            threadFile = new Thread(ThreadFunc) { IsBackground = true };
-            threadFile.Start();
+                threadFile = new Thread(ThreadFunc) { IsBackground = true };
+                threadFile.Start();
+            }
         }
 
         /// <summary>
@@ -362,13 +365,13 @@ public class LogEventArgs : EventArgs
         public static void LogException(Exception ex)
         {
             OnServerLogCallback("出错：" + ex.ToString());
-            if (IsTestMode)
+            if (!IsTestMode)
                 Log("出错：" + ex.ToString(), "MyLog");
         }
 
         public static void LogException(Exception ex, string funcTitle)
         {
-            Log(funcTitle + Encoding.UTF8.GetString(StartMarker), "MyLog");
+            Log(funcTitle + Encoding.UTF8.GetString(StartMarker) + ex.ToString(), "MyLog");
         }
         
 
