@@ -115,7 +115,8 @@ namespace BTPhone.Tests
                 Assert.Equal(Color.Red.ToArgb(), bmp.GetPixel(104, 158).ToArgb());
                 Assert.Equal(Color.Green.ToArgb(), bmp.GetPixel(148, 166).ToArgb());
 
-                // Each step shows the picture at the new index.
+                // Each step shows the picture at the new index and raises SelectChanged, also when
+                // it wraps past either end.
                 guide.btnNext.PerformClick();
                 Assert.Equal(1, guide.CurrentIndex);
                 Assert.Same(images[1], guide.picImage.Image);
@@ -123,7 +124,10 @@ namespace BTPhone.Tests
                 guide.btnPrev.PerformClick();
                 Assert.Equal(2, guide.CurrentIndex);
                 Assert.Same(images[2], guide.picImage.Image);
-                Assert.Equal(2, changes);
+                Assert.Equal(3, changes);
+                guide.btnNext.PerformClick();
+                Assert.Equal(4, changes);
+                guide.btnPrev.PerformClick();
                 guide.ClickAt(new Point(104, 158));
                 Assert.Equal(0, guide.CurrentIndex);
                 Assert.Equal(Color.Blue.ToArgb(), Paint(guide.picImage).GetPixel(100, 75).ToArgb());

@@ -114,16 +114,16 @@ namespace quameVik.CoreModule
             set 
             {
                 // Only an in-range index different from the current one is stored and raises
-                // SelectChanged. Wrapping past either end assigns the field directly, so no
-                // SelectChanged event is raised for it.
+                // SelectChanged. Stepping past either end wraps to the other end and raises it too
+                // when there is more than one picture.
                 if (value >= 0 && value < Count && value != mSelectIndex)
                 {
                     mSelectIndex = value;
                     if (SelectChanged != null) SelectChanged(this, new EventArgs());
                 }
                 else if (value == mSelectIndex || value >= 0 && value < Count && value != mSelectIndex);
-                else if (value >= 0 && value == Count) mSelectIndex = 0;
-                else if (value < 0 && Count - 1 > 0) mSelectIndex = Count - 1;
+                else if (value >= 0 && value == Count) { mSelectIndex = 0; if (Count > 1 && SelectChanged != null) SelectChanged(this, new EventArgs()); }
+                else if (value < 0 && Count - 1 > 0) { mSelectIndex = Count - 1; if (SelectChanged != null) SelectChanged(this, new EventArgs()); }
                 // Redraws the picture and the dots for the index, then re-runs hit testing at a
                 // fixed point (0,0) so the hover index matches the new dot rectangles.
                 UpdateUI();
