@@ -31,6 +31,7 @@ namespace BTPhone.Tests
                 OnMouseDown(new MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0));
                 OnMouseUp(new MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0));
             }
+            public void Enter() { OnMouseEnter(EventArgs.Empty); }
         }
 
         static void Pump(int milliseconds)
@@ -120,6 +121,10 @@ namespace BTPhone.Tests
 
                 label.Click(new Point(2, 2));
                 Assert.Null(clicked);
+                bool entered = false;
+                label.MouseEnter += (s, e) => entered = true;
+                label.Enter();
+                Assert.True(entered);
                 // The words as drawn: inked columns, parted where more than 4 columns lie between.
                 Bitmap bmp = new Bitmap(label.Width, label.Height);
                 label.DrawToBitmap(bmp, new Rectangle(Point.Empty, label.Size));

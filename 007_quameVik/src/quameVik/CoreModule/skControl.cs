@@ -632,6 +632,7 @@ namespace quameVik.CoreModule
         }
         protected override void OnMouseEnter(EventArgs e)
         {
+            base.OnMouseEnter(e);
             this.mMouseState = skMouseState.Hover;
             this.Refresh();
         }
