@@ -125,6 +125,20 @@ namespace BTPhone.Tests
                 label.MouseEnter += (s, e) => entered = true;
                 label.Enter();
                 Assert.True(entered);
+
+                // A background strip of three frames sizes a label to one frame and draws the
+                // frame of its state.
+                Bitmap strip = new Bitmap(30, 90);
+                using (Graphics g = Graphics.FromImage(strip))
+                    for (int i = 0; i < 3; i++)
+                        g.FillRectangle(new SolidBrush(new[] { Color.Red, Color.Lime, Color.Blue }[i]), 0, i * 30, 30, 30);
+                skLabel framed = new skLabel { skBackgroundImage = strip, skBackgroundImageState = skImageState.Leave };
+                host.Controls.Add(framed);
+                framed.skAutoSizeByBackgroudImage = true;
+                Assert.Equal(new Size(30, 30), framed.Size);
+                Bitmap frame = new Bitmap(30, 30);
+                framed.DrawToBitmap(frame, new Rectangle(0, 0, 30, 30));
+                Assert.Equal(Color.Lime.ToArgb(), frame.GetPixel(15, 15).ToArgb());
                 // The words as drawn: inked columns, parted where more than 4 columns lie between.
                 Bitmap bmp = new Bitmap(label.Width, label.Height);
                 label.DrawToBitmap(bmp, new Rectangle(Point.Empty, label.Size));

@@ -466,9 +466,8 @@ namespace quameVik.CoreModule
             if (this.mBackgroundImage != null)
             {
                 base.Width = this.mBackgroundImage.Width;
-                // The width is taken from the whole image, but the height is one third of it. This
-                // differs from the square-frame slicing used by DrawBackgroundImage, so changing
-                // either one changes what the other sizes or draws.
+                // The image is a vertical strip of three frames: the control takes the size of one,
+                // the whole width and a third of the height, which DrawBackgroundImage draws.
                 base.Height = this.mBackgroundImage.Height / 3;
                 if (this.AutoRefresh)
                 {
@@ -724,12 +723,12 @@ namespace quameVik.CoreModule
             {
                 return;
             }
-            // The image is treated as a horizontal strip of square frames, each as wide as the
-            // image is tall. The frame index is the numeric value of skBackgroundImageState, so
-            // the source rectangle starts at state * Height. For example, with a 40-pixel-tall
-            // strip, state 2 reads pixels 80 to 119. Any enum value past the last frame reads
-            // outside the image.
-            g.DrawImage(this.mBackgroundImage, rect, new Rectangle((int)this.skBackgroundImageState * this.skBackgroundImage.Height, 0, this.skBackgroundImage.Height, this.skBackgroundImage.Height), GraphicsUnit.Pixel);
+            // The image is a vertical strip of three frames, each as wide as the image and a third
+            // of its height, the size AdjustSizeByBackgroudImage gives the control. The frame index
+            // is the numeric value of skBackgroundImageState, so the source rectangle starts at
+            // state * Height / 3. For example, with a 90-pixel-tall strip, state 1 reads rows 30 to
+            // 59. Any enum value past the last frame reads outside the image.
+            g.DrawImage(this.mBackgroundImage, rect, new Rectangle(0, (int)this.skBackgroundImageState * (this.skBackgroundImage.Height / 3), this.skBackgroundImage.Width, this.skBackgroundImage.Height / 3), GraphicsUnit.Pixel);
         }
         protected override void OnPaint(PaintEventArgs e)
         {
