@@ -9,9 +9,9 @@ namespace quameVik.Android
         public static skDevice ShareCodeNew()
         {
 
-            // Keeps drawing new codes until the server accepts one, with no attempt limit; a
-            // server that always refuses blocks this call forever.
-            while (true)
+            // Draws new codes until the server accepts one, at most 10 times; null when none was
+            // accepted, so an unreachable or refusing server does not block the caller.
+            for (int i = 0; i < 10; i++)
             {
                 // dev2 is the same object as LocalDevice, so the accepted code is left in
                 // LocalDevice.code.
@@ -26,6 +26,7 @@ namespace quameVik.Android
                     return dev2;
                 }
             }
+            return null;
         }
     }
 }
