@@ -147,7 +147,7 @@ namespace quameVik.Android
         public long packetsReceived;
         public long bytesSent;
         public long bytesReceived;
-        public long totalRoundTripTime;
+        public double totalRoundTripTime;
         public long requestsReceived;
         public long requestsSent;
         public long responsesReceived;
