@@ -1,7 +1,7 @@
 namespace quameVik.Android;
 
 /// <summary>
-/// Values are explicit and gapless from 0 to 11, so add new steps after 11.
+/// Values are explicit and gapless from 0 to 13, so add new steps after 13.
 /// </summary>
 public enum LivingStep
 {
@@ -16,5 +16,7 @@ public enum LivingStep
 	StopCommunication = 8,
 	LStateChangeNotice = 9,
 	LViewerChangeNotice = 10,
-	CastTimeWarn = 11
+	CastTimeWarn = 11,
+	OPEN_WEBSOCKET = 12,
+	WEBSOCKET_OPENED = 13
 }
